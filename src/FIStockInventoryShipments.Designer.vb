@@ -119,7 +119,7 @@ Partial Class FIStockInventoryShipments
         'txtBeginBoxNumber
         '
         Me.extBase.SetCanBeNegative(Me.txtBeginBoxNumber, False)
-        Me.txtBeginBoxNumber.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsStockInvShipmentsReceipt, "BeginBoxNumber", True))
+        Me.txtBeginBoxNumber.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsStockInvShipmentsReceipt, "BeginBoxNr", True))
         Me.extBase.SetIntegerLength(Me.txtBeginBoxNumber, CType(0, Byte))
         Me.txtBeginBoxNumber.Location = New System.Drawing.Point(307, 59)
         Me.txtBeginBoxNumber.MaxLength = 8
@@ -136,7 +136,7 @@ Partial Class FIStockInventoryShipments
         'txtEndBoxNumber
         '
         Me.extBase.SetCanBeNegative(Me.txtEndBoxNumber, False)
-        Me.txtEndBoxNumber.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsStockInvShipmentsReceipt, "EndBoxNumber", True))
+        Me.txtEndBoxNumber.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsStockInvShipmentsReceipt, "EndBoxNr", True))
         Me.extBase.SetIntegerLength(Me.txtEndBoxNumber, CType(0, Byte))
         Me.txtEndBoxNumber.Location = New System.Drawing.Point(307, 82)
         Me.txtEndBoxNumber.MaxLength = 8
@@ -169,7 +169,7 @@ Partial Class FIStockInventoryShipments
         'lblQtyOfBoxesValue
         '
         Me.lblQtyOfBoxesValue.AutoSize = True
-        Me.lblQtyOfBoxesValue.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsStockInvShipmentsReceipt, "BoxQntys", True, System.Windows.Forms.DataSourceUpdateMode.OnValidation, Nothing, "#,###,##0"))
+        Me.lblQtyOfBoxesValue.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsStockInvShipmentsReceipt, "BoxQty", True, System.Windows.Forms.DataSourceUpdateMode.OnValidation, Nothing, "#,###,##0"))
         Me.lblQtyOfBoxesValue.Location = New System.Drawing.Point(305, 108)
         Me.lblQtyOfBoxesValue.Name = "lblQtyOfBoxesValue"
         Me.extBase.SetRequired(Me.lblQtyOfBoxesValue, False)
@@ -385,7 +385,7 @@ Partial Class FIStockInventoryShipments
         'colBeginBox
         '
         Me.colBeginBox.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.None
-        Me.colBeginBox.DataPropertyName = "BeginBoxNumber"
+        Me.colBeginBox.DataPropertyName = "BeginBoxNr"
         DataGridViewCellStyle7.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleRight
         Me.colBeginBox.DefaultCellStyle = DataGridViewCellStyle7
         Me.colBeginBox.FillWeight = 2.597385!
@@ -396,7 +396,7 @@ Partial Class FIStockInventoryShipments
         '
         'colEnd
         '
-        Me.colEnd.DataPropertyName = "EndBoxNumber"
+        Me.colEnd.DataPropertyName = "EndBoxNr"
         DataGridViewCellStyle8.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleRight
         Me.colEnd.DefaultCellStyle = DataGridViewCellStyle8
         Me.colEnd.HeaderText = "End"
@@ -512,7 +512,7 @@ Partial Class FIStockInventoryShipments
         'lblQntyOfBoxes
         '
         Me.lblQntyOfBoxes.AutoSize = True
-        Me.lblQntyOfBoxes.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsStockInvShipmentsReceipt, "BoxQntys", True))
+        Me.lblQntyOfBoxes.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsStockInvShipmentsReceipt, "BoxQty", True))
         Me.lblQntyOfBoxes.Location = New System.Drawing.Point(307, 108)
         Me.lblQntyOfBoxes.Name = "lblQntyOfBoxes"
         Me.extBase.SetRequired(Me.lblQntyOfBoxes, False)
@@ -531,7 +531,7 @@ Partial Class FIStockInventoryShipments
         'txtQtyPerBox
         '
         Me.extBase.SetCanBeNegative(Me.txtQtyPerBox, True)
-        Me.txtQtyPerBox.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsStockInvShipmentsReceipt, "QuantityPerBox", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged, Nothing, "#,##0"))
+        Me.txtQtyPerBox.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsStockInvShipmentsReceipt, "QuantityPerBoxNr", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged, Nothing, "#,##0"))
         Me.extBase.SetIntegerLength(Me.txtQtyPerBox, CType(0, Byte))
         Me.txtQtyPerBox.Location = New System.Drawing.Point(308, 150)
         Me.txtQtyPerBox.MaxLength = 5

@@ -216,7 +216,7 @@ Partial Class FIStockInventorySummary
         'txtReplenishThreshold
         '
         Me.extBase.SetCanBeNegative(Me.txtReplenishThreshold, False)
-        Me.txtReplenishThreshold.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsStateThreshold, "ReplThreshold", True, System.Windows.Forms.DataSourceUpdateMode.OnValidation, Nothing, "#,##0"))
+        Me.txtReplenishThreshold.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsStateThreshold, "ReplenishmentQty", True, System.Windows.Forms.DataSourceUpdateMode.OnValidation, Nothing, "#,##0"))
         Me.extBase.SetIntegerLength(Me.txtReplenishThreshold, CType(0, Byte))
         Me.txtReplenishThreshold.Location = New System.Drawing.Point(318, 145)
         Me.txtReplenishThreshold.MaxLength = 8
@@ -397,7 +397,7 @@ Partial Class FIStockInventorySummary
         '
         'colQuantity
         '
-        Me.colQuantity.DataPropertyName = "AdjQty"
+        Me.colQuantity.DataPropertyName = "AdjustmentQty"
         DataGridViewCellStyle7.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleRight
         DataGridViewCellStyle7.Format = "N0"
         DataGridViewCellStyle7.NullValue = Nothing
