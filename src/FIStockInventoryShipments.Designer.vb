@@ -131,7 +131,7 @@ Partial Class FIStockInventoryShipments
         'bsStockInvShipmentsReceipt
         '
         Me.bsStockInvShipmentsReceipt.DataMember = "cFilteredReceiptList"
-        Me.bsStockInvShipmentsReceipt.DataSource = GetType(TALMEBEX.StockInventorySummary.Interface.BusinessEntities.cStateFIDatasetEntity)
+        Me.bsStockInvShipmentsReceipt.DataSource = New TALMEBEX.StockInventorySummary.Interface.BusinessEntities.cStateFIDatasetEntity()
         '
         'txtEndBoxNumber
         '
@@ -189,8 +189,8 @@ Partial Class FIStockInventoryShipments
         '
         'bsStockInvShipments
         '
-        Me.bsStockInvShipments.DataMember = "cFilteredStockStateShipmentList"
         Me.bsStockInvShipments.DataSource = Me.bsStockInvShipmentsReceipt
+        Me.bsStockInvShipments.DataMember = "cFilteredStockStateShipmentList"
         '
         'lblQtyNotShipped
         '

@@ -178,7 +178,7 @@ Partial Class FIStockInventorySummary
         'bsStateThreshold
         '
         Me.bsStateThreshold.DataMember = "cFIStockStateThresholdList"
-        Me.bsStateThreshold.DataSource = GetType(TALMEBEX.StockInventorySummary.Interface.BusinessEntities.cStateFIDatasetEntity)
+        Me.bsStateThreshold.DataSource = New TALMEBEX.StockInventorySummary.Interface.BusinessEntities.cStateFIDatasetEntity()
         '
         'lblPipelineInventoryValue
         '

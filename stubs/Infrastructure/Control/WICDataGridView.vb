@@ -1,4 +1,6 @@
 ' Stand-in for the shell library's data grid (host program's library).
+Imports System.ComponentModel
+
 Namespace TALMEBEX.Infrastructure.Control
 
     ''' <summary>
@@ -21,6 +23,8 @@ Namespace TALMEBEX.Infrastructure.Control
         ''' </summary>
         Public Property RowValid As Boolean = True
 
+        Private _records As BindingSource
+
         ''' <summary>
         ''' The shared look; the columns do not sort, as the bound lists cannot.
         ''' </summary>
@@ -38,6 +42,49 @@ Namespace TALMEBEX.Infrastructure.Control
             If Me.AddRowButton IsNot Nothing Then Me.AddRowButton.Enabled = canAdd
             If Me.RemoveRowButton IsNot Nothing Then Me.RemoveRowButton.Enabled = canDelete
             Me.ReadOnly = Not canEdit
+        End Sub
+
+        ''' <summary>
+        ''' Follows the BindingSource that the grid shows, so that the columns bind again when its
+        ''' items change type; Mono's grid, unlike the framework's, finds each column's property
+        ''' only when it binds.
+        ''' </summary>
+        Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
+            If Me._records IsNot Nothing Then RemoveHandler Me._records.ListChanged, AddressOf Me.OnRecordsChanged
+            Me._records = TryCast(Me.DataSource, BindingSource)
+            If Me._records IsNot Nothing Then AddHandler Me._records.ListChanged, AddressOf Me.OnRecordsChanged
+            MyBase.OnDataSourceChanged(e)
+        End Sub
+
+        Private Sub OnRecordsChanged(ByVal sender As Object, ByVal e As ListChangedEventArgs)
+            If e.ListChangedType = ListChangedType.PropertyDescriptorChanged Then Me.OnBindingContextChanged(EventArgs.Empty)
+        End Sub
+
+        ''' <summary>
+        ''' Mono's grid keeps its current cell when its rows are reset, and then leaves that cell,
+        ''' which has no column any more; there is nothing to leave.
+        ''' </summary>
+        Protected Overrides Sub OnCellLeave(ByVal e As DataGridViewCellEventArgs)
+            If e.ColumnIndex >= 0 Then MyBase.OnCellLeave(e)
+        End Sub
+
+        ''' <summary>
+        ''' Shows a combo column's display member for the cell's value, as the framework's combo
+        ''' cell does and Mono's does not.
+        ''' </summary>
+        Protected Overrides Sub OnCellFormatting(ByVal e As DataGridViewCellFormattingEventArgs)
+            Dim column As DataGridViewComboBoxColumn = TryCast(Me.Columns(e.ColumnIndex), DataGridViewComboBoxColumn)
+            If column IsNot Nothing AndAlso e.Value IsNot Nothing AndAlso TypeOf column.DataSource Is IList Then
+                For Each item As Object In DirectCast(column.DataSource, IList)
+                    Dim properties As PropertyDescriptorCollection = TypeDescriptor.GetProperties(item)
+                    If Object.Equals(properties(column.ValueMember).GetValue(item), e.Value) Then
+                        e.Value = properties(column.DisplayMember).GetValue(item)
+                        e.FormattingApplied = True
+                        Exit For
+                    End If
+                Next
+            End If
+            MyBase.OnCellFormatting(e)
         End Sub
 
         Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)

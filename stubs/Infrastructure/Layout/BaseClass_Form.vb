@@ -1,4 +1,6 @@
 ' Stand-in for the shell library's TALMEBEX.Infrastructure.Layout base screen (host program's library).
+Imports System.ComponentModel
+
 Namespace TALMEBEX.Infrastructure.Layout
 
     ''' <summary>
@@ -18,6 +20,8 @@ Namespace TALMEBEX.Infrastructure.Layout
         ''' </summary>
         Protected _enableValidate As Boolean
 
+        Private _positionsKept As Boolean
+
         Private ReadOnly lblHeader As Label
         Protected Friend WithEvents lblmodifiedDate As Label
         Protected Friend WithEvents lblModifiedUser As Label
@@ -29,6 +33,8 @@ Namespace TALMEBEX.Infrastructure.Layout
 
         Public Sub New()
             MyBase.New()
+            ' The screens are laid out for 13-pixel labels, which Mono's default font overfills.
+            Me.Font = New Font("Tahoma", 8.0!)
             Me.lblHeader = New Label()
             Me.lblHeader.BackColor = SystemColors.ActiveCaption
             Me.lblHeader.ForeColor = SystemColors.ActiveCaptionText
@@ -85,6 +91,41 @@ Namespace TALMEBEX.Infrastructure.Layout
             MyBase.OnLoad(e)
             Me.SetSecurity()
             Me._enableValidate = True
+        End Sub
+
+        ''' <summary>
+        ''' Before the screen first shows, keeps the position of each of its BindingSources as the
+        ''' framework keeps it and Mono's CurrencyManager does not: a list that gets items through a
+        ''' metadata change has a current item before anyone hears of the change, and an added item
+        ''' becomes the current one.
+        ''' </summary>
+        Protected Overrides Sub SetVisibleCore(ByVal value As Boolean)
+            If value AndAlso Not Me._positionsKept Then
+                Me._positionsKept = True
+                Dim sources As List(Of BindingSource) = Me.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Select(Function(field) TryCast(field.GetValue(Me), BindingSource)).Where(Function(records) records IsNot Nothing).ToList()
+                For Each records As BindingSource In sources
+                    Me.KeepPosition(records)
+                Next
+                ' A list bound to another BindingSource hears its metadata changes; connecting it
+                ' again makes it hear them after the position is kept.
+                For Each records As BindingSource In sources.Where(Function(child) TypeOf child.DataSource Is BindingSource)
+                    Dim parent As Object = records.DataSource
+                    Dim member As String = records.DataMember
+                    records.DataSource = Nothing
+                    records.DataSource = parent
+                    records.DataMember = member
+                Next
+            End If
+            MyBase.SetVisibleCore(value)
+        End Sub
+
+        Private Sub KeepPosition(ByVal records As BindingSource)
+            AddHandler records.CurrencyManager.MetaDataChanged, Sub(sender As Object, e As EventArgs)
+                                                                     If records.Position = -1 AndAlso records.Count > 0 Then records.Position = 0
+                                                                 End Sub
+            AddHandler records.CurrencyManager.ListChanged, Sub(sender As Object, e As ListChangedEventArgs)
+                                                                 If e.ListChangedType = ListChangedType.ItemAdded Then records.Position = e.NewIndex
+                                                             End Sub
         End Sub
 
         ''' <summary>

@@ -40,12 +40,10 @@ Namespace TALMEBEX.Infrastructure.Layout
         End Property
 
         ''' <summary>
-        ''' Adds a record to the navigator's BindingSource, makes it current (Mono's AddNew does not)
-        ''' and opens the fields for it.
+        ''' Adds a record to the navigator's BindingSource and opens the fields for it.
         ''' </summary>
         Protected Overridable Sub OnAddNewItemClick()
-            Dim records As BindingSource = Me.baseNavigatorUserControl.BindingSource
-            records.Position = records.IndexOf(records.AddNew())
+            Me.baseNavigatorUserControl.BindingSource.AddNew()
             Me.MakeReadOnly(False)
         End Sub
 
