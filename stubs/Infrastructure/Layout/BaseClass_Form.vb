@@ -96,8 +96,8 @@ Namespace TALMEBEX.Infrastructure.Layout
         ''' <summary>
         ''' Before the screen first shows, keeps the position of each of its BindingSources as the
         ''' framework keeps it and Mono's CurrencyManager does not: a list that gets items through a
-        ''' metadata change has a current item before anyone hears of the change, and an added item
-        ''' becomes the current one.
+        ''' metadata change has a current item before anyone hears of the change, an added item
+        ''' becomes the current one, and an edit of the current item is announced.
         ''' </summary>
         Protected Overrides Sub SetVisibleCore(ByVal value As Boolean)
             If value AndAlso Not Me._positionsKept Then
@@ -123,9 +123,26 @@ Namespace TALMEBEX.Infrastructure.Layout
             AddHandler records.CurrencyManager.MetaDataChanged, Sub(sender As Object, e As EventArgs)
                                                                      If records.Position = -1 AndAlso records.Count > 0 Then records.Position = 0
                                                                  End Sub
-            AddHandler records.CurrencyManager.ListChanged, Sub(sender As Object, e As ListChangedEventArgs)
-                                                                 If e.ListChangedType = ListChangedType.ItemAdded Then records.Position = e.NewIndex
-                                                             End Sub
+            AddHandler records.ListChanged, Sub(sender As Object, e As ListChangedEventArgs)
+                                                 If e.ListChangedType = ListChangedType.ItemAdded Then records.Position = e.NewIndex
+                                             End Sub
+            ' A value set through a binding or a grid cell is announced as a change of the current
+            ' item, as the framework's BindingSource announces it.
+            Dim watched As Object = Nothing
+            Dim itemChanged As EventHandler = Sub(sender As Object, e As EventArgs) records.ResetCurrentItem()
+            AddHandler records.CurrentChanged, Sub(sender As Object, e As EventArgs)
+                                                    If watched IsNot Nothing Then
+                                                        For Each field As PropertyDescriptor In TypeDescriptor.GetProperties(watched)
+                                                            field.RemoveValueChanged(watched, itemChanged)
+                                                        Next
+                                                    End If
+                                                    watched = If(records.Position >= 0 AndAlso records.Position < records.Count, records.List(records.Position), Nothing)
+                                                    If watched IsNot Nothing Then
+                                                        For Each field As PropertyDescriptor In TypeDescriptor.GetProperties(watched)
+                                                            field.AddValueChanged(watched, itemChanged)
+                                                        Next
+                                                    End If
+                                                End Sub
         End Sub
 
         ''' <summary>
