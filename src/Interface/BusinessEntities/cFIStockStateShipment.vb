@@ -79,7 +79,8 @@ Namespace [Interface].BusinessEntities
 
         ''' <summary>
         ''' The local agency and the distribution date are required; the end box must not come
-        ''' before the begin box, and the boxes must lie within the receipt's boxes.
+        ''' before the begin box, and the boxes must lie within the receipt's boxes once the
+        ''' receipt has them.
         ''' </summary>
         <SelfValidation()> _
         Public Sub Validate(ByVal results As ValidationResults)
@@ -91,7 +92,7 @@ Namespace [Interface].BusinessEntities
             End If
             If Me.EndBoxNr < Me.BeginBoxNr Then
                 results.AddResult(New WICValidationResult(9102, Me, "End", "Begin"))
-            ElseIf Me.Receipt IsNot Nothing AndAlso (Me.BeginBoxNr < Me.Receipt.BeginBoxNr OrElse Me.EndBoxNr > Me.Receipt.EndBoxNr) Then
+            ElseIf Me.Receipt IsNot Nothing AndAlso Me.Receipt.EndBoxNr > 0 AndAlso (Me.BeginBoxNr < Me.Receipt.BeginBoxNr OrElse Me.EndBoxNr > Me.Receipt.EndBoxNr) Then
                 results.AddResult(New WICValidationResult(9104, Me, Me.BeginBoxNr, Me.EndBoxNr, Me.Receipt.BeginBoxNr, Me.Receipt.EndBoxNr))
             End If
         End Sub

@@ -46,8 +46,8 @@ Namespace TALMEBEX.Infrastructure.Control
 
         ''' <summary>
         ''' Follows the BindingSource that the grid shows, so that the columns bind again when its
-        ''' items change type; Mono's grid, unlike the framework's, finds each column's property
-        ''' only when it binds.
+        ''' items change type and an added first row becomes the current row; Mono's grid, unlike
+        ''' the framework's, finds each column's property only when it binds.
         ''' </summary>
         Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
             If Me._records IsNot Nothing Then RemoveHandler Me._records.ListChanged, AddressOf Me.OnRecordsChanged
@@ -57,7 +57,12 @@ Namespace TALMEBEX.Infrastructure.Control
         End Sub
 
         Private Sub OnRecordsChanged(ByVal sender As Object, ByVal e As ListChangedEventArgs)
-            If e.ListChangedType = ListChangedType.PropertyDescriptorChanged Then Me.OnBindingContextChanged(EventArgs.Empty)
+            If e.ListChangedType = ListChangedType.PropertyDescriptorChanged Then
+                Me.OnBindingContextChanged(EventArgs.Empty)
+            ElseIf e.ListChangedType = ListChangedType.ItemAdded AndAlso Me.CurrentCell Is Nothing AndAlso e.NewIndex < Me.RowCount Then
+                ' The first row was made current before the grid showed it.
+                Me.CurrentCell = Me.Rows(e.NewIndex).Cells(Me.FirstDisplayedScrollingColumnIndex)
+            End If
         End Sub
 
         ''' <summary>

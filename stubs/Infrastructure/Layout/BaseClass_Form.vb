@@ -127,9 +127,14 @@ Namespace TALMEBEX.Infrastructure.Layout
                                                  If e.ListChangedType = ListChangedType.ItemAdded Then records.Position = e.NewIndex
                                              End Sub
             ' A value set through a binding or a grid cell is announced as a change of the current
-            ' item, as the framework's BindingSource announces it.
+            ' item, and the other controls bound to it show its values again, as the framework does.
             Dim watched As Object = Nothing
-            Dim itemChanged As EventHandler = Sub(sender As Object, e As EventArgs) records.ResetCurrentItem()
+            Dim itemChanged As EventHandler = Sub(sender As Object, e As EventArgs)
+                                                  records.ResetCurrentItem()
+                                                  For Each shown As Binding In records.CurrencyManager.Bindings
+                                                      If Not shown.Control.ContainsFocus Then shown.ReadValue()
+                                                  Next
+                                              End Sub
             AddHandler records.CurrentChanged, Sub(sender As Object, e As EventArgs)
                                                     If watched IsNot Nothing Then
                                                         For Each field As PropertyDescriptor In TypeDescriptor.GetProperties(watched)
