@@ -24,6 +24,7 @@ Namespace TALMEBEX.Infrastructure.Control
         Public Property RowValid As Boolean = True
 
         Private _records As BindingSource
+        Private _recordType As Type
 
         ''' <summary>
         ''' The shared look; the columns do not sort, as the bound lists cannot.
@@ -57,7 +58,9 @@ Namespace TALMEBEX.Infrastructure.Control
         End Sub
 
         Private Sub OnRecordsChanged(ByVal sender As Object, ByVal e As ListChangedEventArgs)
-            If e.ListChangedType = ListChangedType.PropertyDescriptorChanged Then
+            If e.ListChangedType = ListChangedType.PropertyDescriptorChanged AndAlso ListBindingHelper.GetListItemType(Me._records.List) IsNot Me._recordType Then
+                Me._recordType = ListBindingHelper.GetListItemType(Me._records.List)
+                Me.CancelEdit()
                 Me.OnBindingContextChanged(EventArgs.Empty)
             ElseIf e.ListChangedType = ListChangedType.ItemAdded AndAlso Me.CurrentCell Is Nothing AndAlso e.NewIndex < Me.RowCount Then
                 ' The first row was made current before the grid showed it.
@@ -74,22 +77,67 @@ Namespace TALMEBEX.Infrastructure.Control
         End Sub
 
         ''' <summary>
-        ''' Shows a combo column's display member for the cell's value, as the framework's combo
-        ''' cell does and Mono's does not.
+        ''' Shows a combo column's display member for the cell's value, or nothing for a value not in
+        ''' its list, as the framework's combo cell does and Mono's does not.
         ''' </summary>
         Protected Overrides Sub OnCellFormatting(ByVal e As DataGridViewCellFormattingEventArgs)
             Dim column As DataGridViewComboBoxColumn = TryCast(Me.Columns(e.ColumnIndex), DataGridViewComboBoxColumn)
             If column IsNot Nothing AndAlso e.Value IsNot Nothing AndAlso TypeOf column.DataSource Is IList Then
+                Dim value As Object = e.Value
+                e.Value = Nothing
+                e.FormattingApplied = True
                 For Each item As Object In DirectCast(column.DataSource, IList)
                     Dim properties As PropertyDescriptorCollection = TypeDescriptor.GetProperties(item)
-                    If Object.Equals(properties(column.ValueMember).GetValue(item), e.Value) Then
+                    If Object.Equals(properties(column.ValueMember).GetValue(item), value) Then
                         e.Value = properties(column.DisplayMember).GetValue(item)
-                        e.FormattingApplied = True
                         Exit For
                     End If
                 Next
             End If
             MyBase.OnCellFormatting(e)
+        End Sub
+
+        ''' <summary>
+        ''' A combo cell takes the value of the item picked in its list, as the framework's combo
+        ''' cell does; Mono's would read the picked item's text back as the value, and fail. So the
+        ''' picked value is taken when the item is picked, and before the cell is left.
+        ''' </summary>
+        Protected Overrides Sub OnEditingControlShowing(ByVal e As DataGridViewEditingControlShowingEventArgs)
+            MyBase.OnEditingControlShowing(e)
+            Dim picker As ComboBox = TryCast(e.Control, ComboBox)
+            If picker IsNot Nothing Then
+                RemoveHandler picker.SelectionChangeCommitted, AddressOf Me.OnItemPicked
+                AddHandler picker.SelectionChangeCommitted, AddressOf Me.OnItemPicked
+            End If
+        End Sub
+
+        Private Sub OnItemPicked(ByVal sender As Object, ByVal e As EventArgs)
+            Me.TakePickedItem()
+        End Sub
+
+        Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
+            Me.TakePickedItem()
+            Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+        End Function
+
+        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            Me.TakePickedItem()
+            MyBase.OnMouseDown(e)
+        End Sub
+
+        Protected Overrides Sub OnLeave(ByVal e As EventArgs)
+            Me.TakePickedItem()
+            MyBase.OnLeave(e)
+        End Sub
+
+        Private Sub TakePickedItem()
+            Dim picker As ComboBox = TryCast(Me.EditingControl, ComboBox)
+            If picker IsNot Nothing AndAlso Me.IsCurrentCellInEditMode Then
+                Dim cell As DataGridViewCell = Me.CurrentCell
+                Dim picked As Object = picker.SelectedValue
+                Me.CancelEdit()
+                If picked IsNot Nothing AndAlso Not Object.Equals(cell.Value, picked) Then cell.Value = picked
+            End If
         End Sub
 
         Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)

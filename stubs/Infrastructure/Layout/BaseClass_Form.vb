@@ -1,6 +1,4 @@
 ' Stand-in for the shell library's TALMEBEX.Infrastructure.Layout base screen (host program's library).
-Imports System.ComponentModel
-
 Namespace TALMEBEX.Infrastructure.Layout
 
     ''' <summary>
@@ -20,7 +18,7 @@ Namespace TALMEBEX.Infrastructure.Layout
         ''' </summary>
         Protected _enableValidate As Boolean
 
-        Private _positionsKept As Boolean
+        Private _currencyKept As Boolean
 
         Private ReadOnly lblHeader As Label
         Protected Friend WithEvents lblmodifiedDate As Label
@@ -94,60 +92,21 @@ Namespace TALMEBEX.Infrastructure.Layout
         End Sub
 
         ''' <summary>
-        ''' Before the screen first shows, keeps the position of each of its BindingSources as the
-        ''' framework keeps it and Mono's CurrencyManager does not: a list that gets items through a
-        ''' metadata change has a current item before anyone hears of the change, an added item
-        ''' becomes the current one, and an edit of the current item is announced.
+        ''' Before the screen first shows, has its BindingSources keep their currency and their
+        ''' lists as the framework's do (see CurrencyKeeper and ChildListKeeper).
         ''' </summary>
         Protected Overrides Sub SetVisibleCore(ByVal value As Boolean)
-            If value AndAlso Not Me._positionsKept Then
-                Me._positionsKept = True
+            If value AndAlso Not Me._currencyKept Then
+                Me._currencyKept = True
                 Dim sources As List(Of BindingSource) = Me.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Select(Function(field) TryCast(field.GetValue(Me), BindingSource)).Where(Function(records) records IsNot Nothing).ToList()
                 For Each records As BindingSource In sources
-                    Me.KeepPosition(records)
+                    Dim keeper As New CurrencyKeeper(records)
                 Next
-                ' A list bound to another BindingSource hears its metadata changes; connecting it
-                ' again makes it hear them after the position is kept.
-                For Each records As BindingSource In sources.Where(Function(child) TypeOf child.DataSource Is BindingSource)
-                    Dim parent As Object = records.DataSource
-                    Dim member As String = records.DataMember
-                    records.DataSource = Nothing
-                    records.DataSource = parent
-                    records.DataMember = member
+                For Each records As BindingSource In sources.Where(Function(child) TypeOf child.DataSource Is BindingSource AndAlso child.DataMember <> String.Empty)
+                    Dim follower As New ChildListKeeper(records)
                 Next
             End If
             MyBase.SetVisibleCore(value)
-        End Sub
-
-        Private Sub KeepPosition(ByVal records As BindingSource)
-            AddHandler records.CurrencyManager.MetaDataChanged, Sub(sender As Object, e As EventArgs)
-                                                                     If records.Position = -1 AndAlso records.Count > 0 Then records.Position = 0
-                                                                 End Sub
-            AddHandler records.ListChanged, Sub(sender As Object, e As ListChangedEventArgs)
-                                                 If e.ListChangedType = ListChangedType.ItemAdded Then records.Position = e.NewIndex
-                                             End Sub
-            ' A value set through a binding or a grid cell is announced as a change of the current
-            ' item, and the other controls bound to it show its values again, as the framework does.
-            Dim watched As Object = Nothing
-            Dim itemChanged As EventHandler = Sub(sender As Object, e As EventArgs)
-                                                  records.ResetCurrentItem()
-                                                  For Each shown As Binding In records.CurrencyManager.Bindings
-                                                      If Not shown.Control.ContainsFocus Then shown.ReadValue()
-                                                  Next
-                                              End Sub
-            AddHandler records.CurrentChanged, Sub(sender As Object, e As EventArgs)
-                                                    If watched IsNot Nothing Then
-                                                        For Each field As PropertyDescriptor In TypeDescriptor.GetProperties(watched)
-                                                            field.RemoveValueChanged(watched, itemChanged)
-                                                        Next
-                                                    End If
-                                                    watched = If(records.Position >= 0 AndAlso records.Position < records.Count, records.List(records.Position), Nothing)
-                                                    If watched IsNot Nothing Then
-                                                        For Each field As PropertyDescriptor In TypeDescriptor.GetProperties(watched)
-                                                            field.AddValueChanged(watched, itemChanged)
-                                                        Next
-                                                    End If
-                                                End Sub
         End Sub
 
         ''' <summary>
