@@ -331,7 +331,7 @@ Namespace Microsoft.Practices.CompositeUI.WinForms
         Inherits Panel
         Implements IWorkspace
 
-        Public Sub Show(ByVal smartPart As Object) Implements IWorkspace.Show
+        Public Overloads Sub Show(ByVal smartPart As Object) Implements IWorkspace.Show
             Dim view As Control = DirectCast(smartPart, Control)
             If TypeOf view Is Form Then DirectCast(view, Form).FormBorderStyle = FormBorderStyle.None
             view.Dock = DockStyle.Fill

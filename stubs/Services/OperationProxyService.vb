@@ -3,6 +3,7 @@
 Imports System.IO
 Imports System.Runtime.Serialization.Formatters.Binary
 Imports TALMEBEX.OperationProxyService.Services
+Imports TALMEBEX.Services.Base.BusinessObjects
 Imports TALMEBEX.Services.Operations.BusinessObjects
 Imports TALMEBEX.StandIns
 

@@ -1,5 +1,25 @@
 ' Stand-in for the server's service objects, TALMEBEX.Services.Operations.BusinessObjects, as the
 ' operation proxy hands them to the client (the server itself is not part of this module).
+Imports TALMEBEX.Services.Base.BusinessObjects
+
+Namespace TALMEBEX.Services.Base.BusinessObjects
+
+    ''' <summary>
+    ''' The insert and modify stamps and the change flags that every stored row carries.
+    ''' </summary>
+    <Serializable()> _
+    Public MustInherit Class StateFIRow
+        Public Property isNew As Boolean
+        Public Property isChanged As Boolean
+        Public Property ID As Guid
+        Public Property InsertStfpID As Guid
+        Public Property InsertDt As Date
+        Public Property ModifyStfpID As Guid
+        Public Property ModifyDt As Date
+    End Class
+
+End Namespace
+
 Namespace TALMEBEX.Services.Operations.BusinessObjects
 
     ''' <summary>
@@ -15,20 +35,6 @@ Namespace TALMEBEX.Services.Operations.BusinessObjects
         Public Property FIStockStateReceiptDeletedList As FIStockStateReceipt() = New FIStockStateReceipt() {}
         Public Property FIStockStateThresholdList As FIStockStateThreshold() = New FIStockStateThreshold() {}
         Public Property FIStockStateThresholdDeletedList As FIStockStateThreshold() = New FIStockStateThreshold() {}
-    End Class
-
-    ''' <summary>
-    ''' The insert and modify stamps and the change flags that every stored row carries.
-    ''' </summary>
-    <Serializable()> _
-    Public MustInherit Class StateFIRow
-        Public Property isNew As Boolean
-        Public Property isChanged As Boolean
-        Public Property ID As Guid
-        Public Property InsertStfpID As Guid
-        Public Property InsertDt As Date
-        Public Property ModifyStfpID As Guid
-        Public Property ModifyDt As Date
     End Class
 
     <Serializable()> _
