@@ -47,8 +47,9 @@ Namespace TALMEBEX.Infrastructure.Control
 
         ''' <summary>
         ''' Follows the BindingSource that the grid shows, so that the columns bind again when its
-        ''' items change type and an added first row becomes the current row; Mono's grid, unlike
-        ''' the framework's, finds each column's property only when it binds.
+        ''' items change type, an added first row becomes the current row and a removed row's edit
+        ''' ends; Mono's grid, unlike the framework's, finds each column's property only when it
+        ''' binds.
         ''' </summary>
         Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
             If Me._records IsNot Nothing Then RemoveHandler Me._records.ListChanged, AddressOf Me.OnRecordsChanged
@@ -65,6 +66,9 @@ Namespace TALMEBEX.Infrastructure.Control
             ElseIf e.ListChangedType = ListChangedType.ItemAdded AndAlso Me.CurrentCell Is Nothing AndAlso e.NewIndex < Me.RowCount Then
                 ' The first row was made current before the grid showed it.
                 Me.CurrentCell = Me.Rows(e.NewIndex).Cells(Me.FirstDisplayedScrollingColumnIndex)
+            ElseIf e.ListChangedType = ListChangedType.ItemDeleted Then
+                ' The edit of a removed row would otherwise be written into the row after it.
+                Me.CancelEdit()
             End If
         End Sub
 
