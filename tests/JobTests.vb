@@ -11,6 +11,8 @@ Imports TALMEBEX.StockInventorySummary.Interface.BusinessEntities
 Public Class JobTests
 
     Private Shared ReadOnly Northfield As New Guid("00000002-0000-0000-0000-000000000001")
+    Private Shared ReadOnly Riverside As New Guid("00000002-0000-0000-0000-000000000002")
+    Private Shared ReadOnly NorthfieldMain As New Guid("00000003-0000-0000-0000-000000000001")
 
     ''' <summary>
     ''' Every stored row, with the stamps that an unchanged row must keep through the translators.
@@ -133,6 +135,32 @@ Public Class JobTests
             Assert.Equal("jsmith", Find(Of Label)(shell, "lblModifiedUser").Text)
             Dim grid As DataGridView = Find(Of DataGridView)(shell, "grdDistributionLocalAgencyClinic")
             Assert.Equal({"01 - Northfield", "02 - Riverside"}, grid.Rows.Cast(Of DataGridViewRow)().Select(Function(row) row.Cells(0).FormattedValue))
+
+            ' Viewing the second receipt through Record Date changes nothing.
+            Find(Of Control)(shell, "baseNavigatorUserControl").Controls.OfType(Of ComboBox)().Single().SelectedIndex = 1
+            Application.DoEvents()
+            Assert.Equal({"02 - Riverside", "021 - Riverside Central"}, grid.Rows(0).Cells.Cast(Of DataGridViewCell)().Take(2).Select(Function(cell) cell.FormattedValue))
+            Assert.False(data.CheckIfSaveNeeded())
+            Click(shell, "Close")
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' In Edit the grid's current combo cell is in edit on each receipt shown; moving between
+    ''' receipts takes no value from it.
+    ''' </summary>
+    <Fact()>
+    Public Sub ReceiptsLeftInEditKeepTheirRows()
+        Using shell As ShellForm = Start()
+            Click(shell, "Shipments")
+            Dim navigator As Control = Find(Of Control)(shell, "baseNavigatorUserControl")
+            navigator.Controls.OfType(Of Button)().Single(Function(button) button.Text = "&Edit").PerformClick()
+            For Each index As Integer In {1, 0}
+                navigator.Controls.OfType(Of ComboBox)().Single().SelectedIndex = index
+                Application.DoEvents()
+            Next
+            Assert.Equal({"01 - Northfield", "02 - Riverside", "03 - Lakeview"}, Find(Of DataGridView)(shell, "grdDistributionLocalAgencyClinic").Rows.Cast(Of DataGridViewRow)().Select(Function(row) row.Cells(0).FormattedValue))
+            Assert.False(Presenter(Of StockInventoryShipmentsPresenter)(shell).Data.CheckIfSaveNeeded())
         End Using
     End Sub
 
@@ -157,12 +185,24 @@ Public Class JobTests
             EditCell(grid, 0, "colEnd", "310")
             Assert.Empty(Messages(shell))
 
+            ' Riverside has a clinic that is no inventory point: no default, and a blank first choice.
+            Find(Of Button)(shell, "btnAddRow").PerformClick()
+            EditCell(grid, 1, "LAIDDataGridViewComboBoxColumn", Riverside)
+            EditCell(grid, 1, "ShippedDtDataGridViewTextBoxColumn", Date.Today.ToString("MM/dd/yyyy", CultureInfo.InvariantCulture))
+            EditCell(grid, 1, "colBeginBox", "311")
+            EditCell(grid, 1, "colEnd", "315")
+            grid.CurrentCell = grid.Rows(1).Cells("ClnIDDataGridViewTextBoxColumn")
+            grid.BeginEdit(True)
+            Dim clinics As ComboBox = DirectCast(grid.EditingControl, ComboBox)
+            Assert.Equal({"", "021 - Riverside Central"}, clinics.Items.Cast(Of Object)().Select(Function(item) clinics.GetItemText(item)))
+
             Click(shell, "Save")
             Dim shown As cFIStockStateReceipt = CType(DirectCast(txtBegin.DataBindings(0).DataSource, BindingSource).Current, cFIStockStateReceipt)
             Assert.Equal(receipt.ID, shown.ID)
             Assert.False(shown.isNew)
-            Assert.Equal({Northfield}, shown.cFIStockStateShipmentList.Select(Function(shipment) shipment.LA_ID))
-            Assert.Equal("10", Find(Of Label)(shell, "lblQtyNotShippedValue").Text)
+            Assert.Equal({Northfield, Riverside}, shown.cFIStockStateShipmentList.Select(Function(shipment) shipment.LA_ID))
+            Assert.Equal({NorthfieldMain, Guid.Empty}, shown.cFIStockStateShipmentList.Select(Function(shipment) shipment.Cln_ID.GetValueOrDefault()))
+            Assert.Equal("5", Find(Of Label)(shell, "lblQtyNotShippedValue").Text)
             Assert.True(txtBegin.ReadOnly)
             Assert.True(grid.ReadOnly)
         End Using

@@ -93,13 +93,14 @@ Friend Module StandInShell
 
     ''' <summary>
     ''' Edits a grid cell as the user does: puts it in edit, enters the value (a text, or the value
-    ''' picked in a combo box) and ends the edit.
+    ''' picked in a combo box, which commits the pick) and ends the edit.
     ''' </summary>
     Public Sub EditCell(ByVal grid As DataGridView, ByVal row As Integer, ByVal column As String, ByVal value As Object)
         grid.CurrentCell = grid.Rows(row).Cells(column)
         grid.BeginEdit(True)
         If TypeOf grid.EditingControl Is ComboBox Then
             DirectCast(grid.EditingControl, ComboBox).SelectedValue = value
+            GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid.EditingControl, {EventArgs.Empty})
         Else
             grid.EditingControl.Text = CStr(value)
         End If

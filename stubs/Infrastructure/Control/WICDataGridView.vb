@@ -73,6 +73,15 @@ Namespace TALMEBEX.Infrastructure.Control
         End Sub
 
         ''' <summary>
+        ''' A read-only grid holds no edit, as in the framework; Mono's grid keeps the edit that its
+        ''' current cell began on entry.
+        ''' </summary>
+        Protected Overrides Sub OnReadOnlyChanged(ByVal e As EventArgs)
+            If Me.ReadOnly Then Me.CancelEdit()
+            MyBase.OnReadOnlyChanged(e)
+        End Sub
+
+        ''' <summary>
         ''' Mono's grid keeps its current cell when its rows are reset, and then leaves that cell,
         ''' which has no column any more; there is nothing to leave.
         ''' </summary>
@@ -102,9 +111,11 @@ Namespace TALMEBEX.Infrastructure.Control
         End Sub
 
         ''' <summary>
-        ''' A combo cell takes the value of the item picked in its list, as the framework's combo
-        ''' cell does; Mono's would read the picked item's text back as the value, and fail. So the
-        ''' picked value is taken when the item is picked, and before the cell is left.
+        ''' A combo cell takes the value of the item that the user picks in its list, as the
+        ''' framework's combo cell does; Mono's would read the picked item's text back as the value,
+        ''' and fail. So the picked value is taken when the item is picked, and an edit without a
+        ''' pick is cancelled before the cell is left. An item whose display member is Nothing shows
+        ''' nothing, as in the framework; Mono's list shows the item's type name.
         ''' </summary>
         Protected Overrides Sub OnEditingControlShowing(ByVal e As DataGridViewEditingControlShowingEventArgs)
             MyBase.OnEditingControlShowing(e)
@@ -112,35 +123,42 @@ Namespace TALMEBEX.Infrastructure.Control
             If picker IsNot Nothing Then
                 RemoveHandler picker.SelectionChangeCommitted, AddressOf Me.OnItemPicked
                 AddHandler picker.SelectionChangeCommitted, AddressOf Me.OnItemPicked
+                RemoveHandler picker.Format, AddressOf Me.OnItemFormat
+                AddHandler picker.Format, AddressOf Me.OnItemFormat
+                picker.FormattingEnabled = True
             End If
         End Sub
 
+        Private Sub OnItemFormat(ByVal sender As Object, ByVal e As ListControlConvertEventArgs)
+            If e.Value Is e.ListItem Then e.Value = String.Empty
+        End Sub
+
         Private Sub OnItemPicked(ByVal sender As Object, ByVal e As EventArgs)
-            Me.TakePickedItem()
+            Me.TakePickedItem(True)
         End Sub
 
         Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
-            Me.TakePickedItem()
+            Me.TakePickedItem(False)
             Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
         End Function
 
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
-            Me.TakePickedItem()
+            Me.TakePickedItem(False)
             MyBase.OnMouseDown(e)
         End Sub
 
         Protected Overrides Sub OnLeave(ByVal e As EventArgs)
-            Me.TakePickedItem()
+            Me.TakePickedItem(False)
             MyBase.OnLeave(e)
         End Sub
 
-        Private Sub TakePickedItem()
+        Private Sub TakePickedItem(ByVal userPicked As Boolean)
             Dim picker As ComboBox = TryCast(Me.EditingControl, ComboBox)
             If picker IsNot Nothing AndAlso Me.IsCurrentCellInEditMode Then
                 Dim cell As DataGridViewCell = Me.CurrentCell
                 Dim picked As Object = picker.SelectedValue
                 Me.CancelEdit()
-                If picked IsNot Nothing AndAlso Not Object.Equals(cell.Value, picked) Then cell.Value = picked
+                If userPicked AndAlso picked IsNot Nothing AndAlso Not Object.Equals(cell.Value, picked) Then cell.Value = picked
             End If
         End Sub
 
