@@ -145,8 +145,7 @@ Friend Class FIStockInventoryShipments
     End Sub
 
     Public Sub PrepareToSave() Implements IStockInventoryShipments.PrepareToSave
-        ' The grid stays unbound from bsStockInvShipments until something assigns DataSource
-        ' again.
+        ' The grid stays unbound from bsStockInvShipments until BindData binds it again.
         Me.grdDistributionLocalAgencyClinic.DataSource = Nothing
     End Sub
 
@@ -161,6 +160,8 @@ Friend Class FIStockInventoryShipments
         NavigatorControl.BindingSource = bsStockInvShipmentsReceipt
         bsLocalAgency.DataSource = _presenter.AllLocalAgencies(False)
         bsClinic.DataSource = _presenter.Clinics
+        ' Binds the grid again where PrepareToSave detached it.
+        grdDistributionLocalAgencyClinic.DataSource = bsStockInvShipments
         _dataBind = True
         _editOrNew = False
 
@@ -304,11 +305,15 @@ Friend Class FIStockInventoryShipments
             Dim iRow As Integer = grdDistributionLocalAgencyClinic.CurrentRow.Index
             Dim laid As Guid = grdDistributionLocalAgencyClinic.Rows(iRow).Cells(0).Value
             cbo.SelectedValue = laid
+            ' The grid reuses its editing combo, so the handler is attached once, and only while
+            ' the local agency is edited.
+            RemoveHandler cbo.SelectionChangeCommitted, AddressOf onSelectionChangeCommitted
             AddHandler cbo.SelectionChangeCommitted, AddressOf onSelectionChangeCommitted
         End If
 
         If TypeOf grdDistributionLocalAgencyClinic.EditingControl Is System.Windows.Forms.ComboBox AndAlso grdDistributionLocalAgencyClinic.CurrentCell.ColumnIndex = 1 Then
             Dim cbo As ComboBox = DirectCast(grdDistributionLocalAgencyClinic.EditingControl, ComboBox)
+            RemoveHandler cbo.SelectionChangeCommitted, AddressOf onSelectionChangeCommitted
             cbo.DisplayMember = "ClinicFFID_ClinicName"
 
             cbo.ValueMember = "ID"
@@ -533,9 +538,10 @@ Friend Class FIStockInventoryShipments
 
         Dim ent As cFIStockStateShipment = CType(bsStockInvShipments.Current, cFIStockStateShipment)
         If Not ent Is Nothing Then
-            ' Here any received date value disables Remove Row. It is also disabled while the grid
-            ' is read-only or while a row other than the current position is being edited.
-            btnRemoveRow.Enabled = If((ent.ReceivedDt.HasValue OrElse Me.grdDistributionLocalAgencyClinic.ReadOnly) OrElse _
+            ' A received date later than DateTime.MinValue disables Remove Row. It is also disabled
+            ' while the grid is read-only or while a row other than the current position is being
+            ' edited.
+            btnRemoveRow.Enabled = If(((ent.ReceivedDt.HasValue AndAlso ent.ReceivedDt.Value > DateTime.MinValue) OrElse Me.grdDistributionLocalAgencyClinic.ReadOnly) OrElse _
                                       (Me.grdDistributionLocalAgencyClinic.RowEditing <> -1 AndAlso Me.grdDistributionLocalAgencyClinic.RowEditing <> Me.bsStockInvShipments.Position), False, True)
         End If
 
@@ -574,7 +580,7 @@ Friend Class FIStockInventoryShipments
             For Each row As DataGridViewRow In grdDistributionLocalAgencyClinic.Rows
                 'check if the row is the current row, if it is, ignore it.
                 If ignoreTheRowInEditing = False OrElse row.Index <> Me.grdDistributionLocalAgencyClinic.CurrentRow.Index Then
-                    Dim shipment As cFIStockStateShipment = CType(Me.bsStockInvShipmentsReceipt.Current, cFIStockStateReceipt).cFIStockStateShipmentList(row.Index)
+                    Dim shipment As cFIStockStateShipment = CType(Me.bsStockInvShipmentsReceipt.Current, cFIStockStateReceipt).cFilteredStockStateShipmentList(row.Index)
                     ' A shipment row is locked once it has a received date later than
                     ' DateTime.MinValue. MinValue is treated the same as no date here and in
                     ' OnEditItemClick and btnRemoveRow_Click.

@@ -89,6 +89,8 @@ Friend Class FIStockInventorySummary
         _dataBind = False
         Me.bsStateThreshold.DataSource = _presenter.Data
         Me.bsInvAdjustments.DataSource = _presenter.Data.cFilteredAdjustmentList
+        ' Binds the grid again where PrepareToSave detached it.
+        Me.grdInventoryAdjustment.DataSource = Me.bsInvAdjustments
         _dataBind = True
     End Sub
 
@@ -204,6 +206,8 @@ Friend Class FIStockInventorySummary
     End Sub
 
     Private Sub grdInventoryAdjustment_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles grdInventoryAdjustment.CellBeginEdit
+        ' An edit cancelled without a change leaves no quantity behind for the next one.
+        _intAdjQuantity = 0
         If Me.grdInventoryAdjustment.Columns(e.ColumnIndex).Name = Me.colQuantity.Name AndAlso Not String.IsNullOrEmpty(Me.grdInventoryAdjustment.Rows(e.RowIndex).Cells(Me.colQuantity.Name).Value) Then
             ' Saves the quantity before the edit so CellValueChanged can apply only the
             ' difference. Commas are stripped because the column shows N0 format.

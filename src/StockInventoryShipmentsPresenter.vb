@@ -470,7 +470,6 @@ Public Class StockInventoryShipmentsPresenter
 
     End Function
 
-    <EventSubscription("Close", ThreadOption.UserInterface)> _
     Protected Function CheckAndSave() As Boolean
         Dim blCheckandSave As Boolean = False
         Dim success As Boolean = True

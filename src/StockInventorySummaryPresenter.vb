@@ -459,7 +459,7 @@ Public Class StockInventorySummaryPresenter
 
                 ' Lets the status message paint before the blocking service call.
                 Application.DoEvents()
-                View.SetCursor(Cursors.Default)
+                View.SetCursor(Cursors.WaitCursor)
 
                 'Removes the unchanged data from dataset entity
                 '/////////////////////////////////////////////////
@@ -504,8 +504,7 @@ Public Class StockInventorySummaryPresenter
     ' CheckAndSave:  Checks if child form is valid or if object in dataset is no longer referenced.
     '                To indicate Dispose when the last reference is removed.
     ''//////////////////////////////////////////////////////////////////////////////////
-    <EventSubscription("Close", Thread:=ThreadOption.UserInterface)> _
-      Protected Function CheckAndSave() As Boolean
+    Protected Function CheckAndSave() As Boolean
         Dim checkIfSaveStateFI As Boolean = False
         Dim success As Boolean = True
         ' when the command event is raised, look for any dirty component. saveneeded comes from the component

@@ -74,12 +74,28 @@ Public Class JobTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The order date is typed into the date picker's box and the box is left: the picker writes
+    ''' the date to its binding.
+    ''' </summary>
     <Fact()>
     Public Sub OrderQuantityWithoutOrderDateIsReported()
         Using shell As ShellForm = Start()
+            Dim recorder As New SaveRecorder()
+            shell.RootWorkItem.Services.Add(Of IOperationProxyService)(recorder)
             Click(shell, "Summary")
             Type(Find(Of TextBox)(shell, "txtCurrentOnOrder"), "300")
             Assert.Equal({"Current Order Date is required."}, Messages(shell))
+
+            Dim dateBox As TextBox = Find(Of Control)(shell, "dtmCurrentOrderDate").Controls.OfType(Of TextBox)().Single()
+            dateBox.Focus()
+            dateBox.Text = Date.Today.AddDays(5).ToString("MM/dd/yyyy", CultureInfo.InvariantCulture)
+            Find(Of TextBox)(shell, "txtReplenishThreshold").Focus()
+            Application.DoEvents()
+            Assert.Empty(Messages(shell))
+            Click(shell, "Save")
+            Assert.Equal(300, recorder.Sent.FIStockStateThresholdList.Single().OrderQty)
+            Assert.Equal(Date.Today.AddDays(5), recorder.Sent.FIStockStateThresholdList.Single().OrderDt.Value)
         End Using
     End Sub
 
@@ -142,6 +158,12 @@ Public Class JobTests
             Assert.Equal({"02 - Riverside", "021 - Riverside Central"}, grid.Rows(0).Cells.Cast(Of DataGridViewCell)().Take(2).Select(Function(cell) cell.FormattedValue))
             Assert.False(data.CheckIfSaveNeeded())
             Click(shell, "Close")
+
+            ' A row added in Edit is open for entry, whatever shipments the filter left out.
+            Click(shell, "Shipments")
+            Find(Of Control)(shell, "baseNavigatorUserControl").Controls.OfType(Of Button)().Single(Function(button) button.Text = "&Edit").PerformClick()
+            Find(Of Button)(shell, "btnAddRow").PerformClick()
+            Assert.False(Find(Of DataGridView)(shell, "grdDistributionLocalAgencyClinic").Rows(2).ReadOnly)
         End Using
     End Sub
 
