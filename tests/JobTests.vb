@@ -133,6 +133,12 @@ Public Class JobTests
             Assert.Equal("1,150", Find(Of Label)(shell, "lblCurrentInventoryValue").Text)
             Assert.Equal(1, Find(Of DataGridView)(shell, "grdInventoryAdjustment").RowCount)
             Assert.NotEmpty(Find(Of Label)(shell, "lblWarning").Text)
+
+            ' With no row left, there is nothing for Remove Row to remove, until a row is added.
+            DirectCast(Find(Of DataGridView)(shell, "grdInventoryAdjustment").DataSource, BindingSource).RemoveCurrent()
+            Assert.False(Find(Of Button)(shell, "btnRemoveRow").Enabled)
+            Find(Of Button)(shell, "btnAddRow").PerformClick()
+            Assert.True(Find(Of Button)(shell, "btnRemoveRow").Enabled)
         End Using
     End Sub
 

@@ -25,6 +25,7 @@ Namespace TALMEBEX.Infrastructure.Control
 
         Private _records As BindingSource
         Private _recordType As Type
+        Private _canDelete As Boolean = True
 
         ''' <summary>
         ''' The shared look; the columns do not sort, as the bound lists cannot.
@@ -36,20 +37,25 @@ Namespace TALMEBEX.Infrastructure.Control
         End Sub
 
         ''' <summary>
-        ''' Enables the row buttons by the rights to add and delete; the cells are read-only without
-        ''' the right to edit.
+        ''' Enables the row buttons by the rights to add and delete, Remove Row only while there is a
+        ''' row to remove; the cells are read-only without the right to edit.
         ''' </summary>
         Public Sub SetSecurity(ByVal canAdd As Boolean, ByVal canEdit As Boolean, ByVal canDelete As Boolean)
             If Me.AddRowButton IsNot Nothing Then Me.AddRowButton.Enabled = canAdd
-            If Me.RemoveRowButton IsNot Nothing Then Me.RemoveRowButton.Enabled = canDelete
+            Me._canDelete = canDelete
+            Me.EnableRemoveRow()
             Me.ReadOnly = Not canEdit
+        End Sub
+
+        Private Sub EnableRemoveRow()
+            If Me.RemoveRowButton IsNot Nothing Then Me.RemoveRowButton.Enabled = Me._canDelete AndAlso Me._records IsNot Nothing AndAlso Me._records.Count > 0
         End Sub
 
         ''' <summary>
         ''' Follows the BindingSource that the grid shows, so that the columns bind again when its
-        ''' items change type, an added first row becomes the current row and a removed row's edit
-        ''' ends; Mono's grid, unlike the framework's, finds each column's property only when it
-        ''' binds.
+        ''' items change type, an added first row becomes the current row, a removed row's edit
+        ''' ends and Remove Row follows the rows; Mono's grid, unlike the framework's, finds each
+        ''' column's property only when it binds.
         ''' </summary>
         Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
             If Me._records IsNot Nothing Then RemoveHandler Me._records.ListChanged, AddressOf Me.OnRecordsChanged
@@ -70,6 +76,7 @@ Namespace TALMEBEX.Infrastructure.Control
                 ' The edit of a removed row would otherwise be written into the row after it.
                 Me.CancelEdit()
             End If
+            Me.EnableRemoveRow()
         End Sub
 
         ''' <summary>
