@@ -87,7 +87,6 @@ Public Class StockInventoryShipmentsPresenter
 
     Public ReadOnly Property Clinics() As cClinicLists
         Get
-            Clinics = New cClinicLists
             Clinics = _localagencyService.GetClinics(True, True)
         End Get
     End Property
@@ -115,7 +114,7 @@ Public Class StockInventoryShipmentsPresenter
     ''' entity rather than discarding it.
     ''' </summary>
     <EventSubscription("State FI", ThreadOption.UserInterface)> _
-    Public Sub StateEBTNodeSelected(ByVal sender As Object, ByVal e As EventArgs)
+    Public Sub StateFINodeSelected(ByVal sender As Object, ByVal e As EventArgs)
         _stateFISelected = True
     End Sub
 
@@ -123,9 +122,9 @@ Public Class StockInventoryShipmentsPresenter
     ''' The operation proxy and translator are injected through the constructor. The other
     ''' services are set through the ServiceDependency properties below.
     ''' </summary>
-    Public Sub New(<ServiceDependency()> ByVal FIStockInvShipmentService As OperationProxyService.Services.IOperationProxyService, <ServiceDependency()> ByVal translator As Infrastructure.Interface.Services.IEntityTranslatorService)
+    Public Sub New(<ServiceDependency()> ByVal operationProxyService As OperationProxyService.Services.IOperationProxyService, <ServiceDependency()> ByVal translator As Infrastructure.Interface.Services.IEntityTranslatorService)
         _translator = translator
-        _operationProxyService = FIStockInvShipmentService
+        _operationProxyService = operationProxyService
     End Sub
 
 
@@ -163,9 +162,9 @@ Public Class StockInventoryShipmentsPresenter
         MyBase.OnViewReady()
         MyBase.AddSaveTask("Save", "&Save")
         _systemParamService = WorkItem.Services.Get(Of ISystemParameterService)(True)
-        Dim spList As cSystemParameter = _systemParamService.GetSystemParameter("Operations.StockInventoryTransactionHistory")
-        If spList IsNot Nothing AndAlso spList.IntegerValue.HasValue Then
-            _pastMonths = spList.IntegerValue.Value
+        Dim sysParam As cSystemParameter = _systemParamService.GetSystemParameter("Operations.StockInventoryTransactionHistory")
+        If sysParam IsNot Nothing AndAlso sysParam.IntegerValue.HasValue Then
+            _pastMonths = sysParam.IntegerValue.Value
         End If
 
 
@@ -175,8 +174,8 @@ Public Class StockInventoryShipmentsPresenter
         _fiStockInvShipmentEntity = CType(Me.WorkItem.State("StateFIDatasetEntity"), cStateFIDatasetEntity)
 
         If _fiStockInvShipmentEntity Is Nothing Then
-            Dim stockInvEntityList As TALMEBEX.Services.Operations.BusinessObjects.StateFIDatasetEntity = _operationProxyService.GetStateFI()
-            _fiStockInvShipmentEntity = _translator.Translate(Of cStateFIDatasetEntity)(stockInvEntityList)
+            Dim stateFIDataset As TALMEBEX.Services.Operations.BusinessObjects.StateFIDatasetEntity = _operationProxyService.GetStateFI()
+            _fiStockInvShipmentEntity = _translator.Translate(Of cStateFIDatasetEntity)(stateFIDataset)
         End If
 
 
@@ -210,7 +209,7 @@ Public Class StockInventoryShipmentsPresenter
 
     Private Sub FilterAndModifyData()
         'filter data recorded date past X months and data assigned to the agency it's for
-        Dim asOfDt As Date = DateAndTime.Today.Date.AddMonths(-1 * _pastMonths)
+        Dim asOfDt As Date = DateAndTime.Today.Date.AddMonths(-_pastMonths)
 
         Dim agencies As New Dictionary(Of Guid, cLocalAgency)
         Dim clinicsincounty As New Dictionary(Of Guid, cClinicList)
@@ -299,17 +298,17 @@ Public Class StockInventoryShipmentsPresenter
             ' This starts from Date.MinValue, and a later value replaces it only when strictly
             ' greater. The receipt wins a tie with its shipments. A receipt with nothing newer
             ' than MinValue gets empty ModifiedDt and ModifiedUser strings.
-            If CType(stateFIRec, cWICBusinessObject).LocalModifiedDt > moddt Then
-                moddt = CType(stateFIRec, cWICBusinessObject).LocalModifiedDt
-                modUser = CType(stateFIRec, cWICBusinessObject).ModifiedUserName
-                modDate = CType(stateFIRec, cWICBusinessObject).LocalModifiedDate
+            If stateFIRec.LocalModifiedDt > moddt Then
+                moddt = stateFIRec.LocalModifiedDt
+                modUser = stateFIRec.ModifiedUserName
+                modDate = stateFIRec.LocalModifiedDate
             End If
             For Each stateFIShipment As cFIStockStateShipment In stateFIRec.cFIStockStateShipmentList
 
-                If CType(stateFIShipment, cWICBusinessObject).LocalModifiedDt > moddt Then
-                    moddt = CType(stateFIShipment, cWICBusinessObject).LocalModifiedDt
-                    modUser = CType(stateFIShipment, cWICBusinessObject).ModifiedUserName
-                    modDate = CType(stateFIShipment, cWICBusinessObject).LocalModifiedDate
+                If stateFIShipment.LocalModifiedDt > moddt Then
+                    moddt = stateFIShipment.LocalModifiedDt
+                    modUser = stateFIShipment.ModifiedUserName
+                    modDate = stateFIShipment.LocalModifiedDate
                 End If
 
 
@@ -336,8 +335,6 @@ Public Class StockInventoryShipmentsPresenter
 
     Public Sub ClearErrorMessages()
         Dim errors As New cErrorList()
-
-        errors.Clear()
 
         If _strErrorMsg IsNot Nothing Then
             ' Emptying this buffer is what lets Save proceed again. The empty list published
@@ -428,12 +425,12 @@ Public Class StockInventoryShipmentsPresenter
                 Me._fiStockInvShipmentEntity.RemoveUnchanged()
 
 
-                Dim stockInvEntityList As TALMEBEX.Services.Operations.BusinessObjects.StateFIDatasetEntity = _
+                Dim stateFIDataset As TALMEBEX.Services.Operations.BusinessObjects.StateFIDatasetEntity = _
                     _operationProxyService.SaveStateFI(_translator.Translate(Of TALMEBEX.Services.Operations.BusinessObjects.StateFIDatasetEntity)(_fiStockInvShipmentEntity))
                 ' From here on the saved result replaces the whole entity. Box counts, filters
                 ' and modified info must all be rebuilt, because the old objects are no longer
                 ' referenced.
-                _fiStockInvShipmentEntity = _translator.Translate(Of cStateFIDatasetEntity)(stockInvEntityList)
+                _fiStockInvShipmentEntity = _translator.Translate(Of cStateFIDatasetEntity)(stateFIDataset)
 
                 For Each stockReceipt As cFIStockStateReceipt In _fiStockInvShipmentEntity.cFIStockStateReceiptList
                     Dim totalShippedQty As Integer = 0
@@ -478,7 +475,7 @@ Public Class StockInventoryShipmentsPresenter
 
         ' Without a State FI node selection, the cached entity is discarded, so the next open
         ' reloads from the service.
-        If True = Not _stateFISelected Then
+        If Not _stateFISelected Then
             WorkItem.State.Remove("StateFIDatasetEntity")
 
             If blCheckandSave Then
@@ -508,7 +505,7 @@ Public Class StockInventoryShipmentsPresenter
                 Return success
             End If
 
-        ElseIf True = _stateFISelected Then
+        ElseIf _stateFISelected Then
 
             ' When the State FI node was selected, the entity is kept in WorkItem state for
             ' the next OnViewReady, but only if there are no pending validation errors.
