@@ -25,8 +25,6 @@ Public Class StockInventorySummaryPresenter
     ''' while it is non-empty.
     ''' </summary>
     Dim _strErrorMsg As New Text.StringBuilder
-    Dim _errors As New Infrastructure.Interface.BusinessEntities.ClientList(Of ErrorMessageController.Interface.BusinessEntities.cErrorMessage)
-    Dim _errorstopic As New Infrastructure.Interface.BusinessEntities.ClientList(Of ErrorMessageController.Interface.BusinessEntities.cErrorMessage)
 
     Dim _isChildValid As Boolean = True
     ''' <summary>
@@ -77,7 +75,7 @@ Public Class StockInventorySummaryPresenter
             If sysParam.IntegerValue.HasValue Then
                 ' For example, a parameter of 6 keeps adjustments dated within the six months
                 ' before today.
-                requiredDt = DateTime.Today.AddMonths(0 - sysParam.IntegerValue.Value)
+                requiredDt = DateTime.Today.AddMonths(-sysParam.IntegerValue.Value)
             End If
             Return requiredDt
         End Get
@@ -99,16 +97,16 @@ Public Class StockInventorySummaryPresenter
     'To store boolean state when ever State FI node is selected
     <EventSubscription("State FI", _
        Thread:=ThreadOption.UserInterface)> _
-    Public Sub StateEBTNodeSelected(ByVal sender As Object, ByVal e As EventArgs)
+    Public Sub StateFINodeSelected(ByVal sender As Object, ByVal e As EventArgs)
         _stateFISelected = True
     End Sub
 
 
     'Constructor gets translator and op proxy service injected into object
-    Public Sub New(<ServiceDependency()> ByVal FIStockInvSummaryService As OperationProxyService.Services.IOperationProxyService, _
+    Public Sub New(<ServiceDependency()> ByVal operationProxyService As OperationProxyService.Services.IOperationProxyService, _
                         <ServiceDependency()> ByVal translator As Infrastructure.Interface.Services.IEntityTranslatorService)
         _translator = translator
-        _operationProxyService = FIStockInvSummaryService
+        _operationProxyService = operationProxyService
     End Sub
 
     'Set codeService dependency (injected)
@@ -224,7 +222,7 @@ Public Class StockInventorySummaryPresenter
         Dim shippedLastMonths As Integer = 0
         Dim pipelineShipped As Integer = 0
         Dim pipelineReceived As Integer = 0
-        Dim boxWeights As Integer
+        Dim receiptQuantity As Integer
         Dim boxQuantity As Integer
         Dim userService As UserController.Interface.Services.IUserService
 
@@ -233,10 +231,10 @@ Public Class StockInventorySummaryPresenter
         ' adjustments twice.
         _fiStockInvSummaryEntity.cFilteredAdjustmentList.Clear()
         For Each _adjIterator As [Interface].BusinessEntities.cFIStockStateAdjustment In _fiStockInvSummaryEntity.cFIStockStateAdjustmentList
-            Dim UserName As UserController.Interface.BusinessEntities.cStaffPerson = userService.GetUserNameByStaffPersonID(_adjIterator.ModifyStfpID)
+            Dim staffPerson As UserController.Interface.BusinessEntities.cStaffPerson = userService.GetUserNameByStaffPersonID(_adjIterator.ModifyStfpID)
             ' Staff IDs with no matching user show a blank UpdatedBy.
-            If Not UserName Is Nothing Then
-                _adjIterator.UpdatedBy = UserName.UserID
+            If Not staffPerson Is Nothing Then
+                _adjIterator.UpdatedBy = staffPerson.UserID
             Else
                 _adjIterator.UpdatedBy = String.Empty
             End If
@@ -294,9 +292,9 @@ Public Class StockInventorySummaryPresenter
 
             ' Receipt totals use the receipt's own box range, independent of how many boxes its
             ' shipments list.
-            boxWeights = ((_receiptIterator.EndBoxNr - _receiptIterator.BeginBoxNr + 1) _
+            receiptQuantity = ((_receiptIterator.EndBoxNr - _receiptIterator.BeginBoxNr + 1) _
                           * _receiptIterator.QuantityPerBoxNr)
-            inventoryStockIn += boxWeights
+            inventoryStockIn += receiptQuantity
         Next
 
         '
@@ -388,7 +386,7 @@ Public Class StockInventorySummaryPresenter
     Public Function ValidateAdjustment(ByVal adjustmentList As Infrastructure.Interface.BusinessEntities.ClientList(Of [Interface].BusinessEntities.cFIStockStateAdjustment), ByVal Item As TALMEBEX.StockInventorySummary.Interface.BusinessEntities.cFIStockStateThreshold) As Boolean
 
         Dim errorService As TALMEBEX.ErrorMessageController.Interface.Services.IErrorMessageService = WorkItem.Services.Get(Of TALMEBEX.ErrorMessageController.Interface.Services.IErrorMessageService)(True)
-        ' This local list shadows the field of the same name, so each call starts with no errors.
+        ' A new list on each call, so each call starts with no errors.
         Dim _errors As New Infrastructure.Interface.BusinessEntities.ClientList(Of ErrorMessageController.Interface.BusinessEntities.cErrorMessage)
         _strErrorMsg = New System.Text.StringBuilder
 
@@ -414,9 +412,9 @@ Public Class StockInventorySummaryPresenter
 
         ' Validate Adjustments
         '/////////////////////////
-        For Each _adjusmentIterator As [Interface].BusinessEntities.cFIStockStateAdjustment In adjustmentList
+        For Each _adjustmentIterator As [Interface].BusinessEntities.cFIStockStateAdjustment In adjustmentList
             Dim results As Microsoft.Practices.EnterpriseLibrary.Validation.ValidationResults
-            results = Global.Microsoft.Practices.EnterpriseLibrary.Validation.Validation.Validate(_adjusmentIterator)
+            results = Global.Microsoft.Practices.EnterpriseLibrary.Validation.Validation.Validate(_adjustmentIterator)
             For Each wicResults In results
                 err = errorService.GetErrorMessage(Convert.ToInt32(wicResults.Message))
                 err.PublicErrorDc = String.Format(err.PublicErrorDc, wicResults.Parameters)
@@ -443,16 +441,13 @@ Public Class StockInventorySummaryPresenter
     Protected Overrides Function Save() As Boolean
         Dim success As Boolean = True
         Dim stateFIDataset As TALMEBEX.Services.Operations.BusinessObjects.StateFIDatasetEntity
-        Dim sb As Boolean
         View.SetFocus()
 
         ' Failed validation blocks the save until ValidateAdjustment runs again and passes.
         If Not _strErrorMsg.Length > 0 Then
 
             ' When nothing has changed, no service call is made and True is returned.
-            sb = _fiStockInvSummaryEntity.CheckIfSaveNeeded
-
-            If sb Then
+            If _fiStockInvSummaryEntity.CheckIfSaveNeeded Then
 
                 ' fire async event to publish a busy message to view
                 RaiseEvent ShowStatusMessage(Me, New Infrastructure.Interface.EventArgs(Of String)("Saving FI Stock Inventory ..."))
