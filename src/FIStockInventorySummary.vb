@@ -45,13 +45,13 @@ Friend Class FIStockInventorySummary
     Protected Overrides Sub OnShown(ByVal e As System.EventArgs)
         MyBase.OnShown(e)
 
-        Dim SetSecurity As Infrastructure.Interface.IUnitAccess = _presenter.Setsecurity("State FI Stock Inventory - Summary")
+        Dim unitAccess As Infrastructure.Interface.IUnitAccess = _presenter.Setsecurity("State FI Stock Inventory - Summary")
         ' With no access object, fields keep their designer state and no required flags are
         ' set.
-        If SetSecurity IsNot Nothing Then
-            _canEdit = SetSecurity.CanEdit
+        If unitAccess IsNot Nothing Then
+            _canEdit = unitAccess.CanEdit
             MakeReadOnly(Not _canEdit)
-            Me.grdInventoryAdjustment.SetSecurity(SetSecurity.CanAdd, SetSecurity.CanEdit, SetSecurity.CanDelete)
+            Me.grdInventoryAdjustment.SetSecurity(unitAccess.CanAdd, unitAccess.CanEdit, unitAccess.CanDelete)
 
             ' Order date and quantity are a pair: each is required when the other has a value
             ' and the user can edit.
@@ -99,7 +99,7 @@ Friend Class FIStockInventorySummary
         BindData()
     End Sub
 
-    Protected Overrides Sub MakeReadOnly(ByVal value As Boolean) Implements IStockInventorySummary.makeReadOnly
+    Protected Overrides Sub MakeReadOnly(ByVal value As Boolean) Implements IStockInventorySummary.MakeReadOnly
         Me.txtReplenishThreshold.ReadOnly = value
         Me.txtCurrentOnOrder.ReadOnly = value
         Me.dtmCurrentOrderDate.ReadOnly = value
@@ -135,11 +135,11 @@ Friend Class FIStockInventorySummary
         End If
     End Sub
 
-    Private Sub dtmCurrentOrderDate_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtmCurrentOrderDate.Validated
+    Private Sub dtmCurrentOrderDate_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtmCurrentOrderDate.Validated
         CheckAndSetCurrentOnOrder()
     End Sub
 
-    Private Sub dtmCurrentOrderDate_ValidateDateEntered(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtmCurrentOrderDate.ValidDateEntered
+    Private Sub dtmCurrentOrderDate_ValidDateEntered(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtmCurrentOrderDate.ValidDateEntered
         CheckAndSetCurrentOnOrder()
     End Sub
 
@@ -158,9 +158,8 @@ Friend Class FIStockInventorySummary
 
         ' Takes focus off the grid before the current row is checked.
         SetFocus()
-        Dim CurrentAdjustment As cFIStockStateAdjustment = CType(bsInvAdjustments.Current, cFIStockStateAdjustment)
         ' A row being edited must pass validation before another row can be added.
-        If CurrentAdjustment IsNot Nothing AndAlso Me.grdInventoryAdjustment.RowEditing > -1 Then
+        If Me.CurrentAdjustment IsNot Nothing AndAlso Me.grdInventoryAdjustment.RowEditing > -1 Then
             Me._presenter.ValidateAdjustment(Me.bsInvAdjustments.List, Me.currentBoundItem)
             Me.grdInventoryAdjustment.RowValid = Me._presenter.isChildValid
         End If
@@ -188,11 +187,11 @@ Friend Class FIStockInventorySummary
             ' Rows that already exist go to the deleted list so the save can remove them. New
             ' rows are simply discarded.
             If Not CurrentAdjustment.isNew Then
-                _presenter.Data.cFIStockStateAdjustmentDeletedList.Add(CType(bsInvAdjustments.Current, cFIStockStateAdjustment))
+                _presenter.Data.cFIStockStateAdjustmentDeletedList.Add(CurrentAdjustment)
             End If
             ' The row is removed from the full adjustment list and from the bound filtered
             ' list, so both stay in step.
-            _presenter.Data.cFIStockStateAdjustmentList.Remove(CType(bsInvAdjustments.Current, cFIStockStateAdjustment))
+            _presenter.Data.cFIStockStateAdjustmentList.Remove(CurrentAdjustment)
             Me.bsInvAdjustments.RemoveCurrent()
             ' Refreshes the labels bound to the threshold item so the new totals show.
             Me.bsStateThreshold.CurrencyManager.Refresh()
@@ -249,18 +248,18 @@ Friend Class FIStockInventorySummary
             _presenter.ValidateAdjustment(Me.bsInvAdjustments.List, Me.currentBoundItem)
             Me.grdInventoryAdjustment.RowValid = Me._presenter.isChildValid
         End If
-        ' Column 1 is the quantity. Commas are stripped for numeric entry, and negatives are
+        ' In the quantity column, commas are stripped for numeric entry, and negatives are
         ' allowed because an adjustment can lower inventory.
-        If TypeOf (Me.grdInventoryAdjustment.EditingControl) Is TextBox AndAlso Me.grdInventoryAdjustment.CurrentCell.ColumnIndex = 1 _
+        If TypeOf (Me.grdInventoryAdjustment.EditingControl) Is TextBox AndAlso Me.grdInventoryAdjustment.CurrentCell.ColumnIndex = Me.colQuantity.Index _
                 Then
             Dim aTextBox As TextBox = DirectCast(Me.grdInventoryAdjustment.EditingControl, TextBox)
 
             aTextBox.Text = aTextBox.Text.Replace(",", String.Empty)
-            Me.extBase.SetValueType(DirectCast(Me.grdInventoryAdjustment.EditingControl, TextBox), TALMEBEX.Infrastructure.Control.AcceptedType.Numeric)
-            Me.extBase.SetCanBeNegative(DirectCast(Me.grdInventoryAdjustment.EditingControl, TextBox), True)
+            Me.extBase.SetValueType(aTextBox, TALMEBEX.Infrastructure.Control.AcceptedType.Numeric)
+            Me.extBase.SetCanBeNegative(aTextBox, True)
         End If
-        ' Column 2 is the explanation, which takes free text.
-        If TypeOf (Me.grdInventoryAdjustment.EditingControl) Is TextBox AndAlso Me.grdInventoryAdjustment.CurrentCell.ColumnIndex = 2 _
+        ' The explanation column takes free text.
+        If TypeOf (Me.grdInventoryAdjustment.EditingControl) Is TextBox AndAlso Me.grdInventoryAdjustment.CurrentCell.ColumnIndex = Me.colExplanation.Index _
             Then
             Me.extBase.SetValueType(DirectCast(Me.grdInventoryAdjustment.EditingControl, TextBox), TALMEBEX.Infrastructure.Control.AcceptedType.Text)
         End If
@@ -278,7 +277,7 @@ Friend Class FIStockInventorySummary
         ' detached.
         If _presenter IsNot Nothing AndAlso Me.grdInventoryAdjustment.DataSource IsNot Nothing Then
             If e.ListChangedType = System.ComponentModel.ListChangedType.ItemChanged Then
-                Dim isValid As Boolean = _presenter.ValidateAdjustment(Me.bsInvAdjustments.List, Me.currentBoundItem)
+                _presenter.ValidateAdjustment(Me.bsInvAdjustments.List, Me.currentBoundItem)
                 Me.grdInventoryAdjustment.RowValid = Me._presenter.isChildValid
             End If
         End If
@@ -287,7 +286,7 @@ Friend Class FIStockInventorySummary
     Private Sub bsStateThreshold_ListChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ListChangedEventArgs) Handles bsStateThreshold.ListChanged
         If _presenter IsNot Nothing AndAlso Me.grdInventoryAdjustment.DataSource IsNot Nothing Then
             If currentBoundItem IsNot Nothing AndAlso e.ListChangedType = System.ComponentModel.ListChangedType.ItemChanged Then
-                Dim isValid As Boolean = _presenter.ValidateAdjustment(Me.bsInvAdjustments.List, Me.currentBoundItem)
+                _presenter.ValidateAdjustment(Me.bsInvAdjustments.List, Me.currentBoundItem)
             End If
         End If
     End Sub

@@ -15,7 +15,7 @@ Public Interface IStockInventorySummary
 
    ReadOnly Property CurrentAdjustment() As cFIStockStateAdjustment
 
-   Sub makeReadOnly(ByVal value As Boolean)
+   Sub MakeReadOnly(ByVal value As Boolean)
 
    Sub SetCursor(ByVal theCursor As Cursor)
 
