@@ -70,7 +70,7 @@ Friend Class FIStockInventoryShipments
         NavigatorControl.NavigatorEditIsEnabled = False
         FormatGrdInventoryItem()
         ' Remove Row stays enabled only for a selected shipment with no real received date.
-        btnRemoveRow.Enabled = If(Me.CurrentShipment Is Nothing OrElse (Me.CurrentShipment.ReceivedDt.HasValue AndAlso Me.CurrentShipment.ReceivedDt.Value <> DateTime.MinValue), False, True)
+        btnRemoveRow.Enabled = Not (Me.CurrentShipment Is Nothing OrElse (Me.CurrentShipment.ReceivedDt.HasValue AndAlso Me.CurrentShipment.ReceivedDt.Value <> DateTime.MinValue))
         _editOrNew = True
 
     End Sub
@@ -101,11 +101,11 @@ Friend Class FIStockInventoryShipments
         If Not _unitaccess Is Nothing Then
             Me._canEdit = _unitaccess.CanEdit
             Me._canAdd = _unitaccess.CanAdd
-            Dim receipt As cFIStockStateReceipt = CType(Me.bsStockInvShipmentsReceipt.Current, cFIStockStateReceipt)
+            Dim receipt As cFIStockStateReceipt = Me.CurrentStock
             If Not receipt Is Nothing Then
                 ' A receipt can be deleted only while it has no shipments. With no current
                 ' receipt, the unit's delete right applies unchanged.
-                Me._canDelete = If(_unitaccess.CanDelete AndAlso CurrentStock.cFIStockStateShipmentList.Count = 0, True, False)
+                Me._canDelete = _unitaccess.CanDelete AndAlso receipt.cFIStockStateShipmentList.Count = 0
             Else
                 Me._canDelete = _unitaccess.CanDelete
             End If
@@ -188,10 +188,10 @@ Friend Class FIStockInventoryShipments
         Me.dtmReceivedDate.ReadOnly = value
         Me.txtComments.ReadOnly = value
         Me.grdDistributionLocalAgencyClinic.ReadOnly = value
-        Me.btnAddRow.Enabled = Not (value)
+        Me.btnAddRow.Enabled = Not value
         ' This enables Remove Row regardless of the current shipment. The row and position
         ' handlers narrow it again.
-        Me.btnRemoveRow.Enabled = Not (value)
+        Me.btnRemoveRow.Enabled = Not value
         ' Required markers show only while the fields are editable.
         Me.extBase.SetRequired(lblBeginBoxNumber, Not value)
         Me.extBase.SetRequired(lblEndBoxNumber, Not value)
@@ -212,10 +212,10 @@ Friend Class FIStockInventoryShipments
         'We need to wait until the data-bound rows have been created and the RowEditing property has been set on the grid.
         'Otherwise we will be validating a new row (thus triggering errors in the UI, even though the 
         'underlying object may not be touched)
-        Dim ent As cFIStockStateShipment = CType(bsStockInvShipments.Current, cFIStockStateShipment)
+        Dim ent As cFIStockStateShipment = Me.CurrentShipment
         If Not ent Is Nothing AndAlso grdDistributionLocalAgencyClinic.RowEditing > -1 Then
             'Update the validity status
-            NavigatorControl.EnableNavigation = _presenter.Validate(CType(bsStockInvShipmentsReceipt.Current, cFIStockStateReceipt), CType(bsStockInvShipments.Current, cFIStockStateShipment))
+            NavigatorControl.EnableNavigation = _presenter.Validate(Me.CurrentStock, ent)
             grdDistributionLocalAgencyClinic.RowValid = _presenter.isChildValid
         End If
 
@@ -240,27 +240,26 @@ Friend Class FIStockInventoryShipments
     Private Sub grdDistributionLocalAgencyClinic_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdDistributionLocalAgencyClinic.RowEnter
 
         If _enableValidate AndAlso Not e.RowIndex < 0 AndAlso grdDistributionLocalAgencyClinic.RowValid Then
-            Dim grdRow As cFIStockStateShipment = CType(bsStockInvShipments.Current, cFIStockStateShipment)
+            Dim grdRow As cFIStockStateShipment = Me.CurrentShipment
             If Not grdRow Is Nothing Then
                 ' Read-only rows are the received ones locked by FormatGrdInventoryItem, so Remove
                 ' Row is off on them.
-                btnRemoveRow.Enabled = If(grdDistributionLocalAgencyClinic.Rows(e.RowIndex).ReadOnly OrElse grdDistributionLocalAgencyClinic.ReadOnly, False, True)
+                btnRemoveRow.Enabled = Not (grdDistributionLocalAgencyClinic.Rows(e.RowIndex).ReadOnly OrElse grdDistributionLocalAgencyClinic.ReadOnly)
             End If
         End If
     End Sub
 
     Private Sub grdDistributionLocalAgencyClinic_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdDistributionLocalAgencyClinic.CellValueChanged
 
-        Dim grdRow As cFIStockStateShipment = CType(bsStockInvShipments.Current, cFIStockStateShipment)
+        Dim grdRow As cFIStockStateShipment = Me.CurrentShipment
         If Not grdRow Is Nothing AndAlso grdDistributionLocalAgencyClinic.Columns(e.ColumnIndex).Name = Me.LAIDDataGridViewComboBoxColumn.Name Then
             ' Changing the local agency resets the clinic cell to _clinicId.
             ' onSelectionChangeCommitted sets _clinicId.
             grdDistributionLocalAgencyClinic.Rows(e.RowIndex).Cells(ClnIDDataGridViewTextBoxColumn.Name).Value = _clinicId
         End If
 
-        ' Indexes 3 and 4 are colBeginBox and colEnd in the designer's AddRange order. Reordering
-        ' the columns changes which edits refresh the receipt's box counts.
-        If e.RowIndex >= 0 AndAlso (e.ColumnIndex = 3 OrElse e.ColumnIndex = 4) Then
+        ' An edit of a shipment's begin or end box refreshes the receipt's box counts.
+        If e.RowIndex >= 0 AndAlso (e.ColumnIndex = Me.colBeginBox.Index OrElse e.ColumnIndex = Me.colEnd.Index) Then
             bsStockInvShipmentsReceipt.CurrencyManager.Refresh()
         End If
 
@@ -290,12 +289,12 @@ Friend Class FIStockInventoryShipments
 
         If _dataBind Then
             'Update the validity status
-            NavigatorControl.EnableNavigation = _presenter.Validate(CType(bsStockInvShipmentsReceipt.Current, cFIStockStateReceipt), CType(bsStockInvShipments.Current, cFIStockStateShipment))
+            NavigatorControl.EnableNavigation = _presenter.Validate(Me.CurrentStock, Me.CurrentShipment)
             grdDistributionLocalAgencyClinic.RowValid = _presenter.isChildValid
         End If
 
         'set combo box columns
-        If TypeOf grdDistributionLocalAgencyClinic.EditingControl Is System.Windows.Forms.ComboBox AndAlso grdDistributionLocalAgencyClinic.CurrentCell.ColumnIndex = 0 Then
+        If TypeOf grdDistributionLocalAgencyClinic.EditingControl Is System.Windows.Forms.ComboBox AndAlso grdDistributionLocalAgencyClinic.CurrentCell.ColumnIndex = Me.LAIDDataGridViewComboBoxColumn.Index Then
             Dim cbo As ComboBox = DirectCast(grdDistributionLocalAgencyClinic.EditingControl, ComboBox)
             cbo.DisplayMember = "LocalAgency_FFID_Name"
             cbo.ValueMember = "ID"
@@ -303,7 +302,7 @@ Friend Class FIStockInventoryShipments
             ' stays bound to bsLocalAgency.
             cbo.DataSource = _presenter(True)
             Dim iRow As Integer = grdDistributionLocalAgencyClinic.CurrentRow.Index
-            Dim laid As Guid = grdDistributionLocalAgencyClinic.Rows(iRow).Cells(0).Value
+            Dim laid As Guid = grdDistributionLocalAgencyClinic.Rows(iRow).Cells(Me.LAIDDataGridViewComboBoxColumn.Name).Value
             cbo.SelectedValue = laid
             ' The grid reuses its editing combo, so the handler is attached once, and only while
             ' the local agency is edited.
@@ -311,7 +310,7 @@ Friend Class FIStockInventoryShipments
             AddHandler cbo.SelectionChangeCommitted, AddressOf onSelectionChangeCommitted
         End If
 
-        If TypeOf grdDistributionLocalAgencyClinic.EditingControl Is System.Windows.Forms.ComboBox AndAlso grdDistributionLocalAgencyClinic.CurrentCell.ColumnIndex = 1 Then
+        If TypeOf grdDistributionLocalAgencyClinic.EditingControl Is System.Windows.Forms.ComboBox AndAlso grdDistributionLocalAgencyClinic.CurrentCell.ColumnIndex = Me.ClnIDDataGridViewTextBoxColumn.Index Then
             Dim cbo As ComboBox = DirectCast(grdDistributionLocalAgencyClinic.EditingControl, ComboBox)
             RemoveHandler cbo.SelectionChangeCommitted, AddressOf onSelectionChangeCommitted
             cbo.DisplayMember = "ClinicFFID_ClinicName"
@@ -321,7 +320,7 @@ Friend Class FIStockInventoryShipments
             'get the la
             Dim iRow As Integer = grdDistributionLocalAgencyClinic.CurrentRow.Index
 
-            Dim laid As Guid = grdDistributionLocalAgencyClinic.Rows(iRow).Cells(0).Value
+            Dim laid As Guid = grdDistributionLocalAgencyClinic.Rows(iRow).Cells(Me.LAIDDataGridViewComboBoxColumn.Name).Value
 
             Dim htLaHash As Hashtable = New Hashtable()
             htLaHash.Add("ID", laid)
@@ -329,7 +328,7 @@ Friend Class FIStockInventoryShipments
             Dim la As cLocalAgency = _presenter(True).FindFirstInTheList(htLaHash)
 
             If Not la Is Nothing Then
-                Dim clinicid As Guid = grdDistributionLocalAgencyClinic.Rows(iRow).Cells(1).Value
+                Dim clinicid As Guid = grdDistributionLocalAgencyClinic.Rows(iRow).Cells(Me.ClnIDDataGridViewTextBoxColumn.Name).Value
                 Dim clinics As ClientList(Of cClinicList) = New ClientList(Of cClinicList)()
                 clinics.AddRange(la.cClinicListList.FindAll(Function(item) item.InventoryPointIn = True And item.InventoryPointIn IsNot Nothing))
                 ' If only some clinics are inventory points, a blank entry is placed first and
@@ -351,19 +350,18 @@ Friend Class FIStockInventoryShipments
         'if the current cell is a box number column, 
         'enable box number validation
         If TypeOf grdDistributionLocalAgencyClinic.EditingControl Is System.Windows.Forms.TextBox AndAlso _
-          grdDistributionLocalAgencyClinic.CurrentCell.ColumnIndex = 3 Then
-            ' Columns 3, 4 and 5 are Begin, End and Box Qnty in AddRange order. Their editing text
-            ' boxes accept numbers only.
+          grdDistributionLocalAgencyClinic.CurrentCell.ColumnIndex = Me.colBeginBox.Index Then
+            ' The Begin, End and Box Qnty editing text boxes accept numbers only.
             extBase.SetValueType(CType(grdDistributionLocalAgencyClinic.EditingControl, TextBox), AcceptedType.NumericType)
         End If
 
         If TypeOf grdDistributionLocalAgencyClinic.EditingControl Is System.Windows.Forms.TextBox AndAlso _
-         grdDistributionLocalAgencyClinic.CurrentCell.ColumnIndex = 4 Then
+         grdDistributionLocalAgencyClinic.CurrentCell.ColumnIndex = Me.colEnd.Index Then
             extBase.SetValueType(CType(grdDistributionLocalAgencyClinic.EditingControl, TextBox), AcceptedType.NumericType)
         End If
 
         If TypeOf grdDistributionLocalAgencyClinic.EditingControl Is System.Windows.Forms.TextBox AndAlso _
-         grdDistributionLocalAgencyClinic.CurrentCell.ColumnIndex = 5 Then
+         grdDistributionLocalAgencyClinic.CurrentCell.ColumnIndex = Me.ColBoxQnty.Index Then
             extBase.SetValueType(CType(grdDistributionLocalAgencyClinic.EditingControl, TextBox), AcceptedType.NumericType)
         End If
 
@@ -375,16 +373,16 @@ Friend Class FIStockInventoryShipments
 
         If returnVal Then
 
-            Dim currentReceipt As cFIStockStateReceipt = CType(bsStockInvShipmentsReceipt.Current, cFIStockStateReceipt)
+            Dim currentReceipt As cFIStockStateReceipt = Me.CurrentStock
 
-            Dim grdRow As cFIStockStateShipment = CType(bsStockInvShipments.Current, cFIStockStateShipment)
+            Dim grdRow As cFIStockStateShipment = Me.CurrentShipment
             ' Even after confirmation, a shipment with a real received date is not removed. If no
             ' shipment is selected, the guard still passes so the not-shipped total is recomputed.
             If grdRow Is Nothing OrElse grdRow.ReceivedDt.HasValue = False OrElse grdRow.ReceivedDt.Value = DateTime.MinValue Then
 
                 If Not grdRow Is Nothing Then
                     'If the current item is a new item, do not keep track for the delete
-                    If Not grdRow.isNew Then currentReceipt.cFIStockStateShipmentDeletedList.Add(Me.CurrentShipment)
+                    If Not grdRow.isNew Then currentReceipt.cFIStockStateShipmentDeletedList.Add(grdRow)
                     ' The shipment leaves the binding source before the receipt's list, so the
                     ' grid rows summed below no longer include it.
                     bsStockInvShipments.RemoveCurrent()
@@ -401,8 +399,8 @@ Friend Class FIStockInventoryShipments
                     For Each aRow As DataGridViewRow In grdDistributionLocalAgencyClinic.Rows
 
                         'Caculate the total number of boxes in shipments grid as Qnty
-                        Dim beginValue As String = grdDistributionLocalAgencyClinic.Rows.Item(aRow.Index).Cells(Me.colBeginBox.Name).Value
-                        Dim endValue As String = grdDistributionLocalAgencyClinic.Rows.Item(aRow.Index).Cells(Me.colEnd.Name).Value
+                        Dim beginValue As String = aRow.Cells(Me.colBeginBox.Name).Value
+                        Dim endValue As String = aRow.Cells(Me.colEnd.Name).Value
                         Dim beginNumber As Integer = 0
                         Dim endNumber As Integer = 0
                         If Not String.IsNullOrEmpty(beginValue) Then beginNumber = Convert.ToInt32(beginValue)
@@ -420,11 +418,11 @@ Friend Class FIStockInventoryShipments
                     Next
 
                     'Update Quantity not Shipped
-                    currentReceipt.BoxQtyNotShipped = CType(currentReceipt.BoxQty, Integer) - returnSum
+                    currentReceipt.BoxQtyNotShipped = currentReceipt.BoxQty - returnSum
                     ' BoxQtyNotShipped was set in code, not through a bound control, so the
                     ' bindings are reset to make the labels bound to it re-read the value.
                     bsStockInvShipmentsReceipt.ResetBindings(False)
-                    NavigatorControl.EnableNavigation = _presenter.Validate(CType(bsStockInvShipmentsReceipt.Current, cFIStockStateReceipt), Nothing)
+                    NavigatorControl.EnableNavigation = _presenter.Validate(Me.CurrentStock, Nothing)
 
                     grdDistributionLocalAgencyClinic.RowValid = True
                     SetSecurity()
@@ -435,9 +433,9 @@ Friend Class FIStockInventoryShipments
 
             FormatGrdInventoryItem()
 
-            Dim ent As cFIStockStateShipment = CType(bsStockInvShipments.Current, cFIStockStateShipment)
+            Dim ent As cFIStockStateShipment = Me.CurrentShipment
 
-            btnRemoveRow.Enabled = If(ent Is Nothing OrElse (ent.ReceivedDt.HasValue AndAlso ent.ReceivedDt.Value <> DateTime.MinValue), False, True)
+            btnRemoveRow.Enabled = Not (ent Is Nothing OrElse (ent.ReceivedDt.HasValue AndAlso ent.ReceivedDt.Value <> DateTime.MinValue))
             _editOrNew = False
         Else
             grdDistributionLocalAgencyClinic.Focus()
@@ -461,22 +459,22 @@ Friend Class FIStockInventoryShipments
 
     Private Sub bsStockInvShipments_AddingNew(ByVal sender As Object, ByVal e As AddingNewEventArgs) Handles bsStockInvShipments.AddingNew
 
-        Dim iParent As cFIStockStateReceipt = CType(bsStockInvShipmentsReceipt.Current, cFIStockStateReceipt)
+        Dim iParent As cFIStockStateReceipt = Me.CurrentStock
         ' This needs a current receipt, because iParent.ID is read without a check.
         e.NewObject = _presenter.CreateFIStockInvShipments(iParent.ID)
-        CurrentStock.cFIStockStateShipmentList.Add(CType(e.NewObject, cFIStockStateShipment))
+        iParent.cFIStockStateShipmentList.Add(CType(e.NewObject, cFIStockStateShipment))
 
     End Sub
 
     Private Sub bsStockInvShipmentsReceipt_CurrentChanged(ByVal sender As Object, ByVal e As EventArgs) Handles bsStockInvShipmentsReceipt.CurrentChanged
 
-        Dim iReceipt As cFIStockStateReceipt = CType(bsStockInvShipmentsReceipt.Current, cFIStockStateReceipt)
+        Dim iReceipt As cFIStockStateReceipt = Me.CurrentStock
 
         If Not _presenter Is Nothing AndAlso _enableValidate Then
             ' Only a new receipt is validated when it becomes current.
             If Not iReceipt Is Nothing AndAlso iReceipt.isNew Then
                 'update the validity status
-                NavigatorControl.EnableNavigation = _presenter.Validate(iReceipt, CType(bsStockInvShipments.Current, cFIStockStateShipment))
+                NavigatorControl.EnableNavigation = _presenter.Validate(iReceipt, Me.CurrentShipment)
                 grdDistributionLocalAgencyClinic.RowValid = _presenter.isChildValid
             End If
         End If
@@ -487,7 +485,7 @@ Friend Class FIStockInventoryShipments
 
         If Not _presenter Is Nothing AndAlso _enableValidate Then
             If e.ListChangedType = ListChangedType.ItemChanged Then
-                NavigatorControl.EnableNavigation = _presenter.Validate(CType(bsStockInvShipmentsReceipt.Current, cFIStockStateReceipt), CType(bsStockInvShipments.Current, cFIStockStateShipment))
+                NavigatorControl.EnableNavigation = _presenter.Validate(Me.CurrentStock, Me.CurrentShipment)
             End If
         End If
 
@@ -503,13 +501,13 @@ Friend Class FIStockInventoryShipments
 
         If Not _presenter Is Nothing AndAlso _enableValidate Then
 
-            Dim iChild As cFIStockStateShipment = CType(bsStockInvShipments.Current, cFIStockStateShipment)
+            Dim iChild As cFIStockStateShipment = Me.CurrentShipment
 
             ' Only new shipments are validated here, and only when no row is in edit. Otherwise a
             ' freshly added, untouched row would show errors.
             If Not iChild Is Nothing AndAlso iChild.isNew AndAlso grdDistributionLocalAgencyClinic.RowEditing <= -1 Then
                 'update the validity status
-                NavigatorControl.EnableNavigation = _presenter.Validate(CType(bsStockInvShipmentsReceipt.Current, cFIStockStateReceipt), CType(bsStockInvShipments.Current, cFIStockStateShipment))
+                NavigatorControl.EnableNavigation = _presenter.Validate(Me.CurrentStock, iChild)
                 grdDistributionLocalAgencyClinic.RowValid = _presenter.isChildValid
                 'non-smart way to make the view refreshed properly.
                 FormatGrdInventoryItem(True)
@@ -525,7 +523,7 @@ Friend Class FIStockInventoryShipments
         If Not _presenter Is Nothing AndAlso _enableValidate Then
             If e.ListChangedType = ListChangedType.ItemChanged Then
                 'update the validity status
-                NavigatorControl.EnableNavigation = _presenter.Validate(CType(bsStockInvShipmentsReceipt.Current, cFIStockStateReceipt), CType(bsStockInvShipments.Current, cFIStockStateShipment))
+                NavigatorControl.EnableNavigation = _presenter.Validate(Me.CurrentStock, Me.CurrentShipment)
                 grdDistributionLocalAgencyClinic.RowValid = _presenter.isChildValid
                 'non-smart way to make the view refreshed properly.
                 FormatGrdInventoryItem(True)
@@ -536,13 +534,13 @@ Friend Class FIStockInventoryShipments
 
     Private Sub bsStockInvShipments_PositionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles bsStockInvShipments.PositionChanged
 
-        Dim ent As cFIStockStateShipment = CType(bsStockInvShipments.Current, cFIStockStateShipment)
+        Dim ent As cFIStockStateShipment = Me.CurrentShipment
         If Not ent Is Nothing Then
             ' A received date later than DateTime.MinValue disables Remove Row. It is also disabled
             ' while the grid is read-only or while a row other than the current position is being
             ' edited.
-            btnRemoveRow.Enabled = If(((ent.ReceivedDt.HasValue AndAlso ent.ReceivedDt.Value > DateTime.MinValue) OrElse Me.grdDistributionLocalAgencyClinic.ReadOnly) OrElse _
-                                      (Me.grdDistributionLocalAgencyClinic.RowEditing <> -1 AndAlso Me.grdDistributionLocalAgencyClinic.RowEditing <> Me.bsStockInvShipments.Position), False, True)
+            btnRemoveRow.Enabled = Not ((ent.ReceivedDt.HasValue AndAlso ent.ReceivedDt.Value > DateTime.MinValue) OrElse Me.grdDistributionLocalAgencyClinic.ReadOnly OrElse _
+                                        (Me.grdDistributionLocalAgencyClinic.RowEditing <> -1 AndAlso Me.grdDistributionLocalAgencyClinic.RowEditing <> Me.bsStockInvShipments.Position))
         End If
 
     End Sub
@@ -572,19 +570,18 @@ Friend Class FIStockInventoryShipments
 
         'set the box quantity, receipt and user columns to readonly
         If Me.grdDistributionLocalAgencyClinic.Rows.Count > 0 Then
-            ' Indexes 5 to 10 are Box Qnty through Verify By in AddRange order, so reordering the
-            ' columns changes which ones are locked.
-            For i As Integer = 5 To 10
+            ' Box Qnty through Verify By are locked.
+            For i As Integer = Me.ColBoxQnty.Index To Me.colVerifyBy.Index
                 grdDistributionLocalAgencyClinic.Columns.Item(i).ReadOnly = True
             Next
             For Each row As DataGridViewRow In grdDistributionLocalAgencyClinic.Rows
                 'check if the row is the current row, if it is, ignore it.
                 If ignoreTheRowInEditing = False OrElse row.Index <> Me.grdDistributionLocalAgencyClinic.CurrentRow.Index Then
-                    Dim shipment As cFIStockStateShipment = CType(Me.bsStockInvShipmentsReceipt.Current, cFIStockStateReceipt).cFilteredStockStateShipmentList(row.Index)
+                    Dim shipment As cFIStockStateShipment = Me.CurrentStock.cFilteredStockStateShipmentList(row.Index)
                     ' A shipment row is locked once it has a received date later than
                     ' DateTime.MinValue. MinValue is treated the same as no date here and in
                     ' OnEditItemClick and btnRemoveRow_Click.
-                    row.ReadOnly = If(shipment.ReceivedDt.HasValue AndAlso shipment.ReceivedDt.Value > DateTime.MinValue, True, False)
+                    row.ReadOnly = shipment.ReceivedDt.HasValue AndAlso shipment.ReceivedDt.Value > DateTime.MinValue
                 End If
             Next
         End If

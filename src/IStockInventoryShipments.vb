@@ -1,6 +1,5 @@
 Imports System.Windows.Forms
 Imports TALMEBEX.StockInventorySummary.Interface.BusinessEntities
-Imports TALMEBEX.Infrastructure.Interface.Events
 
 
 ''' <summary>
