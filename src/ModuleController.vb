@@ -22,7 +22,7 @@ Public Class ModuleController
     ''' </summary>
     Public Overrides Sub Run()
 
-        'Register the EntityTransalators
+        'Register the EntityTranslators
         RegisterEntityTranslators()
 
         'Add services
@@ -100,15 +100,15 @@ Public Class ModuleController
         Dim sessionId As Guid = loginService.GetSessionID()
         Dim users As Dictionary(Of Guid, String) = loginService.GetUserNames()
 
-        Dim entitytranslatorservice As IEntityTranslatorService = WorkItem.Services.[Get](Of IEntityTranslatorService)(True)
+        Dim entityTranslatorService As IEntityTranslatorService = WorkItem.Services.[Get](Of IEntityTranslatorService)(True)
 
         ' Each translator takes over conversion for one entity type. The dataset translator
         ' depends on the adjustment, receipt and threshold translators registered alongside it.
-        entitytranslatorservice.RegisterEntityTranslator(New FIStockStateShipmentTranslator(stfpId, users))
-        entitytranslatorservice.RegisterEntityTranslator(New StateFIDatasetTranslator(sessionId))
-        entitytranslatorservice.RegisterEntityTranslator(New FIStockStateAdjustmentTranslator(stfpId, users))
-        entitytranslatorservice.RegisterEntityTranslator(New FIStockStateReceiptTranslator(stfpId, users))
-        entitytranslatorservice.RegisterEntityTranslator(New FIStockStateThresholdTranslator(stfpId, users))
+        entityTranslatorService.RegisterEntityTranslator(New FIStockStateShipmentTranslator(stfpId, users))
+        entityTranslatorService.RegisterEntityTranslator(New StateFIDatasetTranslator(sessionId))
+        entityTranslatorService.RegisterEntityTranslator(New FIStockStateAdjustmentTranslator(stfpId, users))
+        entityTranslatorService.RegisterEntityTranslator(New FIStockStateReceiptTranslator(stfpId, users))
+        entityTranslatorService.RegisterEntityTranslator(New FIStockStateThresholdTranslator(stfpId, users))
     End Sub
 #End Region
 End Class
