@@ -187,8 +187,18 @@ Public Class JobTests
                 navigator.Controls.OfType(Of ComboBox)().Single().SelectedIndex = index
                 Application.DoEvents()
             Next
-            Assert.Equal({"01 - Northfield", "02 - Riverside", "03 - Lakeview"}, Find(Of DataGridView)(shell, "grdDistributionLocalAgencyClinic").Rows.Cast(Of DataGridViewRow)().Select(Function(row) row.Cells(0).FormattedValue))
+            Dim grid As DataGridView = Find(Of DataGridView)(shell, "grdDistributionLocalAgencyClinic")
+            Assert.Equal({"01 - Northfield", "02 - Riverside", "03 - Lakeview"}, grid.Rows.Cast(Of DataGridViewRow)().Select(Function(row) row.Cells(0).FormattedValue))
             Assert.False(Presenter(Of StockInventoryShipmentsPresenter)(shell).Data.CheckIfSaveNeeded())
+
+            ' Riverside's row, removed while a new row is pending, gives its boxes back.
+            Find(Of Button)(shell, "btnAddRow").PerformClick()
+            grid.CurrentCell = grid.Rows(1).Cells(0)
+            Confirming = True
+            Find(Of Button)(shell, "btnRemoveRow").PerformClick()
+            Confirming = False
+            Assert.Equal({"01 - Northfield", "03 - Lakeview", Nothing}, grid.Rows.Cast(Of DataGridViewRow)().Select(Function(row) row.Cells(0).FormattedValue))
+            Assert.Equal("26", Find(Of Label)(shell, "lblQtyNotShippedValue").Text)
         End Using
     End Sub
 

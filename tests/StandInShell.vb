@@ -19,7 +19,7 @@ Friend Module StandInShell
     ''' Starts and shows the shell on a copy of the shipped data file, changed first by edit when
     ''' given. Disposing the shell does not raise FormClosing, so it asks nothing. A message box
     ''' would wait for a user: one that shows is closed and fails the test when the shell is
-    ''' disposed.
+    ''' disposed, unless the test is confirming.
     ''' </summary>
     Public Function Start(Optional ByVal edit As Action(Of XElement) = Nothing) As ShellForm
         Dim data As XElement = XElement.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data.xml"))
@@ -32,8 +32,12 @@ Friend Module StandInShell
             Dim guard As New Timer() With {.Interval = 500, .Enabled = True}
             AddHandler guard.Tick, Sub()
                                        For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(form) form.Modal).ToList()
-                                           asked.Add(box.Text)
-                                           box.Close()
+                                           If Confirming Then
+                                               box.DialogResult = DialogResult.Yes
+                                           Else
+                                               asked.Add(box.Text)
+                                               box.Close()
+                                           End If
                                        Next
                                    End Sub
             AddHandler shell.Disposed, Sub()
@@ -47,6 +51,11 @@ Friend Module StandInShell
             IO.File.Delete(file)
         End Try
     End Function
+
+    ''' <summary>
+    ''' While set, a message box that shows is answered Yes, as the user confirming, and fails nothing.
+    ''' </summary>
+    Public Confirming As Boolean
 
     ''' <summary>
     ''' A data edit that gives the Shipments screen these view and update levels.

@@ -26,6 +26,7 @@ Namespace TALMEBEX.Infrastructure.Control
         Private _records As BindingSource
         Private _recordType As Type
         Private _canDelete As Boolean = True
+        Private _columnOfRemovedRow As Integer = -1
 
         ''' <summary>
         ''' The shared look; the columns do not sort, as the bound lists cannot.
@@ -144,10 +145,28 @@ Namespace TALMEBEX.Infrastructure.Control
             Me.TakePickedItem(True)
         End Sub
 
+        ''' <summary>
+        ''' While the grid still holds the current row that its list has let go, Mono's grid moves to
+        ''' the row after it and sets the list's position to that row's old index, a row too far. As
+        ''' in the framework, the grid then only leaves its current cell, and takes the current row
+        ''' from the list's position once the row is gone (OnRowsRemoved).
+        ''' </summary>
         Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
             Me.TakePickedItem(False)
+            If rowIndex >= 0 AndAlso Me._records IsNot Nothing AndAlso Me.Rows.Count > Me._records.Count Then
+                Me._columnOfRemovedRow = columnIndex
+                MyBase.SetCurrentCellAddressCore(-1, -1, setAnchorCellAddress, False, throughMouseClick)
+                Return False
+            End If
             Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
         End Function
+
+        Protected Overrides Sub OnRowsRemoved(ByVal e As DataGridViewRowsRemovedEventArgs)
+            MyBase.OnRowsRemoved(e)
+            Dim column As Integer = Me._columnOfRemovedRow
+            Me._columnOfRemovedRow = -1
+            If column >= 0 AndAlso Me._records.Position >= 0 AndAlso Me._records.Position < Me.RowCount Then Me.CurrentCell = Me.Rows(Me._records.Position).Cells(column)
+        End Sub
 
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             Me.TakePickedItem(False)
